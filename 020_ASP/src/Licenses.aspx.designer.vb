@@ -1,0 +1,75 @@
+Option Strict On
+Option Explicit On
+
+
+Partial Public Class Licenses
+
+    '''<summary>
+    '''dsLicenseKey control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents dsLicenseKey As Global.System.Web.UI.WebControls.SqlDataSource
+
+    '''<summary>
+    '''lblLogin control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lblLogin As Global.DevExpress.Web.ASPxEditors.ASPxLabel
+
+    '''<summary>
+    '''hlHelp control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents hlHelp As Global.DevExpress.Web.ASPxEditors.ASPxHyperLink
+
+    '''<summary>
+    '''dvEdit control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents dvEdit As Global.System.Web.UI.WebControls.DetailsView
+
+    '''<summary>
+    '''lblNumberLicenses control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lblNumberLicenses As Global.DevExpress.Web.ASPxEditors.ASPxLabel
+
+    '''<summary>
+    '''Profile property.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated property.
+    '''</remarks>
+    Protected ReadOnly Property Profile() As Global.System.Web.Profile.DefaultProfile
+        Get
+            Return CType(Context.Profile, Global.System.Web.Profile.DefaultProfile)
+        End Get
+    End Property
+
+    '''<summary>
+    '''ApplicationInstance property.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated property.
+    '''</remarks>
+    Protected ReadOnly Property ApplicationInstance() As Global.System.Web.HttpApplication
+        Get
+            Return CType(Context.ApplicationInstance, Global.System.Web.HttpApplication)
+        End Get
+    End Property
+End Class
