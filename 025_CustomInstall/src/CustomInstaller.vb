@@ -61,18 +61,26 @@ Imports System.Runtime.InteropServices
         ' No separator is added, so DIR must end with a backslash: "C:\Apps\ITM\" gives
         ' "C:\Apps\ITM\itm".
         Dim InstDir As String = Context.Parameters("DIR") & "itm"
+        InstallStatusDialog.Show()
         CreateWebFolder(InstDir, "itm", True)
         logToFile("web folder", "done")
+        ShowDone(InstallStatusDialog.lblWebFolderDone)
 
         ' CreateDB shows its own errors and returns, so the service step runs even when the
         ' database was not created.
         CreateDB()
         logToFile("DBCreate", "done")
+        ShowDone(InstallStatusDialog.lblDBdone)
 
         ' Create the service
         ServiceInstall(Asm, True)
         logToFile("service", "done")
+        ShowDone(InstallStatusDialog.lblServiceDone)
 
+    End Sub
+    Private Shared Sub ShowDone(ByVal lblDone As Label)
+        lblDone.Visible = True
+        InstallStatusDialog.Refresh()
     End Sub
     Public Overrides Sub Commit(ByVal savedState As System.Collections.IDictionary)
         MyBase.Commit(savedState)
@@ -241,13 +249,13 @@ End Sub
             Dim Asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
 
             ' This will create the database.
-            strConnString.ConnectionString = "Server=.\SQLEXPRESS;Integrated security=True;"
+            strConnString.ConnectionString = My.Settings.masterConnectionString
             ' This name must match the Initial Catalog below.
             strCreateDB = "CREATE DATABASE [IssueTracking];"
             ExecuteQuery(strConnString.ConnectionString, cmdNewDB, strCreateDB)
 
             ' Create tables.
-            strConnString.ConnectionString = "Server=.\SQLEXPRESS;Integrated security=True;" & _
+            strConnString.ConnectionString = My.Settings.masterConnectionString & _
                 "Initial Catalog=IssueTracking"
             ExecuteQuery(strConnString.ConnectionString, cmdCreateTbls, GetSql(Asm, "DBTables.sql"))
         Catch x As Exception

@@ -1,0 +1,2 @@
+-- Runs on the master connection at uninstall.
+DROP DATABASE [IssueTracking];
