@@ -17,10 +17,12 @@ if ! listening 1433; then
 fi
 if [ ! -f "$data/IssueTracking.db" ]; then
   (cd "$root/025_CustomInstall/src/bin/Debug/net48" &&
-   xvfb-run -a mono "$root/stubs/InstallUtil/bin/Debug/net48/InstallUtil.exe" "/DIR=$PWD/" CustomInstall.dll >"$run/install.log")
+   xvfb-run -a mono "$root/stubs/InstallUtil/bin/Debug/net48/InstallUtil.exe" "/DIR=$PWD/" CustomInstall.dll >"$run/install.log" 2>&1 || true)
+  [ -f "$data/IssueTracking.db" ] || { echo "The database was not installed: see $run/install.log" >&2; exit 1; }
 fi
 
 nohup fastcgi-mono-server4 "/applications=/:$root/site" "/socket=tcp:127.0.0.1:$((port + 1000))" >"$run/fastcgi.log" 2>&1 &
+echo $! >"$run/fastcgi.pid"
 cat >"$run/nginx.conf" <<CONF
 pid $run/nginx.pid;
 error_log $run/nginx-error.log;

@@ -2,6 +2,7 @@ Imports System.Web.Security
 
 Partial Public Class AdminMessages
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 

@@ -4,6 +4,7 @@ Imports DevExpress.Web.Data
 
 Partial Class AdminProjects
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 

@@ -1,5 +1,6 @@
 Partial Class AdminUsers
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -2,6 +2,7 @@ Imports DevExpress.Web
 
 Public Class Default_aspx
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected WithEvents dsTasks As Global.System.Web.UI.WebControls.SqlDataSource
     Protected WithEvents dsStatus As Global.System.Web.UI.WebControls.SqlDataSource

@@ -15,7 +15,7 @@ Public Class NewTask
     Protected WithEvents dvEdit As System.Web.UI.WebControls.DetailsView
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        LoginCheck(Session, Response)
+        Helper.LoginCheck(Session, Response)
 
         If (Not IsPostBack) Then
             Session.Remove("JustSubmitted")
@@ -70,7 +70,7 @@ Public Class NewTask
 
         ' This must run before the redirect, because Response.Redirect ends the response and
         ' nothing after it executes.
-        dbLogToDB(Session("TaskID"), "Task is created.", "Creation time is " & String.Format("{0:dd/MM/yyyy hh:mm}", Now()), e.Values("VerID"))
+        SQLexec.dbLogToDB(Session("TaskID"), "Task is created.", "Creation time is " & String.Format("{0:dd/MM/yyyy hh:mm}", Now()), e.Values("VerID"))
         Response.Redirect("Default.aspx")
 
     End Sub

@@ -4,6 +4,7 @@ Imports DevExpress.Web.ASPxEditors
 
 Public Class TaskForward
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 

@@ -1,6 +1,7 @@
 Imports DevExpress.Web.ASPxEditors
 Imports DevExpress.Web
 Imports System.Data.SqlClient
+Imports System.Web.UI.WebControls
 
 Public Class TaskStatus
     Inherits System.Web.UI.Page

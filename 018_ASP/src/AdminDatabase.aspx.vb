@@ -10,6 +10,7 @@ Imports System.Drawing
 
 Public Class AdminDatabase
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Helper.LoginCheck(Session, Response)  ' Checks if User is loged in.If not redirect to login page.

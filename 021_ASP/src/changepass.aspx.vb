@@ -3,6 +3,7 @@ Imports System.Data.SqlClient
 
 Partial Public Class ChangePass
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Call Helper.LoginCheck(Session, Response)

@@ -8,6 +8,7 @@ Imports DevExpress.Web.ASPxEditors
 
 Partial Public Class TaskDelete
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Call Helper.LoginCheck(Session, Response)

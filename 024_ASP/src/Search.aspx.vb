@@ -5,6 +5,7 @@ Imports System.Data.OleDb
 
 Public Class Search
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

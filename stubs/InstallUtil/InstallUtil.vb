@@ -34,7 +34,13 @@ Module InstallUtil
             If Not uninstall Then installers.ForEach(Sub(i) i.Rollback(state))
             Return 1
         End Try
-        If Not uninstall Then installers.ForEach(Sub(i) i.Commit(state))
+        If uninstall Then Return 0
+        Try
+            installers.ForEach(Sub(i) i.Commit(state))
+        Catch ex As Exception
+            Console.Error.WriteLine("An exception occurred during the Commit phase: " & ex.Message)
+            Return 1
+        End Try
         Return 0
     End Function
 End Module

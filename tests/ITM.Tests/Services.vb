@@ -55,17 +55,32 @@ Public Module Services
         End Get
     End Property
 
-    ''' <summary>Runs the installer host on a copy of the installer under Xvfb; /u uninstalls.</summary>
+    ''' <summary>Starts an X server (Xvfb) for the installer's dialog, once.</summary>
+    Private Function StartDisplay() As String
+        Dim number As Integer = 100 + Process.GetCurrentProcess().Id Mod 500
+        If Not File.Exists($"/tmp/.X11-unix/X{number}") Then
+            Dim xvfb As Process = Process.Start("Xvfb", $":{number} -nolisten tcp")
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() xvfb.Kill()
+            Do Until File.Exists($"/tmp/.X11-unix/X{number}")
+                Threading.Thread.Sleep(100)
+            Loop
+        End If
+        Return ":" & number
+    End Function
+
+    ''' <summary>Runs the installer host on a copy of the installer; /u uninstalls.</summary>
     Public Function RunInstaller(ByVal uninstall As Boolean) As String
         StartSqlServer()
         File.Copy(Path.Combine(Root, "025_CustomInstall/src/bin/Debug/net48/CustomInstall.dll"), Path.Combine(InstallDir, "CustomInstall.dll"), True)
-        Dim info As New ProcessStartInfo("xvfb-run", $"-a mono {Path.Combine(Root, "stubs/InstallUtil/bin/Debug/net48/InstallUtil.exe")} {If(uninstall, "/u ", "")}/DIR={InstallDir}/ CustomInstall.dll") With {
-            .WorkingDirectory = InstallDir, .RedirectStandardOutput = True}
+        Dim info As New ProcessStartInfo("mono", $"{Path.Combine(Root, "stubs/InstallUtil/bin/Debug/net48/InstallUtil.exe")} {If(uninstall, "/u ", "")}/DIR={InstallDir}/ CustomInstall.dll") With {
+            .WorkingDirectory = InstallDir, .RedirectStandardOutput = True, .RedirectStandardError = True}
         info.Environment("MONO_IOMAP") = "all"
+        info.Environment("DISPLAY") = StartDisplay()
         Using p As Process = Process.Start(info)
+            Dim errors = p.StandardError.ReadToEndAsync()
             Dim output As String = p.StandardOutput.ReadToEndAsync().Result
             If Not p.WaitForExit(180000) Then p.Kill(True)
-            Return output
+            Return output & errors.Result
         End Using
     End Function
 
@@ -84,3 +99,70 @@ Public Module Services
         End Using
     End Function
 End Module
+
+''' <summary>
+''' The site as README's start.sh serves it, on its own port, against the tests' SQL stand-in.
+''' </summary>
+Public Module Site
+    Public Const Port As Integer = 8090
+    Private started As Boolean
+
+    Public Sub StartSite()
+        If started Then Return
+        EnsureInstalled()
+        Dim run As String = Path.Combine(DataDir, "run")
+        Dim info As New ProcessStartInfo("bash", $"""{Path.Combine(Root, "start.sh")}""")
+        info.Environment("ITM_PORT") = Port.ToString()
+        info.Environment("ITM_SQL_DATA") = DataDir
+        info.Environment("ITM_RUN") = run
+        Using p As Process = Process.Start(info)
+            p.WaitForExit()
+        End Using
+        AddHandler AppDomain.CurrentDomain.ProcessExit,
+            Sub() Process.Start("bash", $"-c ""kill $(cat {run}/nginx.pid) $(cat {run}/fastcgi.pid)""").WaitForExit()
+        Using client As New Net.Http.HttpClient()
+            For i As Integer = 1 To 120
+                Try
+                    If client.GetAsync($"http://127.0.0.1:{Port}/Login.aspx").Result.IsSuccessStatusCode Then Exit For
+                Catch ex As AggregateException
+                End Try
+                Threading.Thread.Sleep(1000)
+            Next
+        End Using
+        started = True
+    End Sub
+End Module
+
+''' <summary>A browser session: keeps cookies, follows redirects, posts forms back with their hidden fields.</summary>
+Public Class Browser
+    Private ReadOnly client As New Net.Http.HttpClient(New Net.Http.HttpClientHandler With {.CookieContainer = New Net.CookieContainer()}) With {
+        .BaseAddress = New Uri($"http://127.0.0.1:{Site.Port}/"), .Timeout = TimeSpan.FromMinutes(2)}
+    Public Property Url As String
+    Public Property Html As String
+
+    Public Sub New()
+        StartSite()
+    End Sub
+
+    Private Function Load(ByVal response As Net.Http.HttpResponseMessage) As String
+        Url = response.RequestMessage.RequestUri.AbsolutePath
+        Html = response.Content.ReadAsStringAsync().Result
+        Return Html
+    End Function
+
+    Public Function [Get](ByVal path As String) As String
+        Return Load(client.GetAsync(path).Result)
+    End Function
+
+    ''' <summary>Posts the current page's form back with its hidden fields, the given fields and the clicked control.</summary>
+    Public Function Post(ByVal fields As Dictionary(Of String, String)) As String
+        Dim form As New Dictionary(Of String, String)
+        For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(Html, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
+            form(m.Groups(1).Value) = Net.WebUtility.HtmlDecode(m.Groups(2).Value)
+        Next
+        For Each pair In fields
+            form(pair.Key) = pair.Value
+        Next
+        Return Load(client.PostAsync(Url, New Net.Http.FormUrlEncodedContent(form)).Result)
+    End Function
+End Class

@@ -2,6 +2,7 @@ Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports DevExpress.Web.ASPxClasses
 Imports DevExpress.Web.ASPxEditors
+Imports ValidationSettings = DevExpress.Web.ASPxEditors.ValidationSettings
 Imports DevExpress.Web.ASPxGridView
 
 Namespace ASP
@@ -12,12 +13,6 @@ Namespace ASP
         Private Shared initialized As Boolean
         Private Shared stringResource As Object
         Private Shared fileDependencies As Object
-
-        Protected dsProjects As SqlDataSource
-        Protected dsAvailable As SqlDataSource
-        Protected dsMembers As SqlDataSource
-        Protected lbxAvailable As ListBox
-        Protected lbxMembers As ListBox
 
         Public Sub New()
             MyBase.New()

@@ -4,6 +4,7 @@ Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports DevExpress.Web.ASPxClasses
 Imports DevExpress.Web.ASPxEditors
+Imports ValidationSettings = DevExpress.Web.ASPxEditors.ValidationSettings
 Imports DevExpress.Web.ASPxGridView
 Imports DevExpress.Web.ASPxPager
 Imports DevExpress.Web.ASPxPopupControl
@@ -13,12 +14,6 @@ Namespace ASP
 Public Class _default_aspx
     Inherits Default_aspx
     Implements System.Web.IHttpHandler
-
-    Protected WithEvents dsTasks As SqlDataSource
-    Protected WithEvents dsStatus As SqlDataSource
-    Protected WithEvents dsUsers As SqlDataSource
-    Protected WithEvents dsMessages As SqlDataSource
-    Protected WithEvents pnlMessage As Panel
 
     Private Shared __initialized As Boolean
     Private Shared __stringResource As Object

@@ -7,6 +7,7 @@ Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports DevExpress.Web.ASPxClasses
 Imports DevExpress.Web.ASPxEditors
+Imports ValidationSettings = DevExpress.Web.ASPxEditors.ValidationSettings
 
 Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _

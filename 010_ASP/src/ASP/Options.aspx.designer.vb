@@ -5,20 +5,11 @@ Imports System.Web.Compilation
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports DevExpress.Web.ASPxEditors
+Imports ValidationSettings = DevExpress.Web.ASPxEditors.ValidationSettings
 
 Namespace ASP
 Public Class options_aspx
     Inherits Settings
-
-    '''<summary>
-    '''dsUsers control.
-    '''</summary>
-    Protected WithEvents dsUsers As Global.System.Web.UI.WebControls.SqlDataSource
-
-    '''<summary>
-    '''dvOptions control.
-    '''</summary>
-    Protected WithEvents dvOptions As Global.System.Web.UI.WebControls.DetailsView
 
     Public Sub New()
         AppRelativeVirtualPath = "~/Options.aspx"

@@ -6,6 +6,7 @@ Imports System.Web.UI.HtmlControls
 Imports System.Globalization
 Imports DevExpress.Web.ASPxClasses
 Imports DevExpress.Web.ASPxEditors
+Imports ValidationSettings = DevExpress.Web.ASPxEditors.ValidationSettings
 Imports DevExpress.Web.ASPxGridView
 Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _

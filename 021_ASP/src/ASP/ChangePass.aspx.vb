@@ -5,6 +5,7 @@ Imports System.Data.SqlClient
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports DevExpress.Web.ASPxEditors
+Imports ValidationSettings = DevExpress.Web.ASPxEditors.ValidationSettings
 Imports DevExpress.Web.ASPxClasses
 Imports DevExpress.Web.ASPxTabControl
 

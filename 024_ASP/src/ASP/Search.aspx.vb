@@ -17,8 +17,6 @@ Namespace ASP
 
         Private Shared __fileDependencies As Object
 
-        Protected WithEvents dsTasks As Global.System.Web.UI.WebControls.SqlDataSource
-
         Public Sub New()
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/Search.aspx"
