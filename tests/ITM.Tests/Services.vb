@@ -154,6 +154,14 @@ Public Class Browser
         Return Load(client.GetAsync(path).Result)
     End Function
 
+    ''' <summary>Logs in through Login.aspx as a user does; the seeded project "master" has ID 1.</summary>
+    Public Function LogIn(Optional ByVal user As String = "admin", Optional ByVal password As String = "admin23", Optional ByVal projectID As String = "1") As String
+        [Get]("Login.aspx")
+        Return Post(New Dictionary(Of String, String) From {
+            {"ctl00$ContentPlaceHolder1$tbUser", user}, {"ctl00$ContentPlaceHolder1$tbPass", password},
+            {"ctl00$ContentPlaceHolder1$cbProject", projectID}, {"ctl00$ContentPlaceHolder1$btnLogIn", "LogIn"}})
+    End Function
+
     ''' <summary>Posts the current page's form back with its hidden fields, the given fields and the clicked control.</summary>
     Public Function Post(ByVal fields As Dictionary(Of String, String)) As String
         Dim form As New Dictionary(Of String, String)
