@@ -22,7 +22,7 @@ Partial Class MasterPage
         ' user label is hidden and the project label is left unset.
         If Request.ServerVariables("SCRIPT_NAME").ToLower.Contains("/login.aspx") Then
             lblCurrentUser.Visible = False
-        Else
+        ElseIf Session("ProjectID") IsNot Nothing Then ' an unlicensed admin reaches Licenses.aspx before a project is chosen
             lblCurrentProject.Text = "Project: " & SQLexec.Read("SELECT Name FROM Projects WHERE ID = " & Session("ProjectID"))
         End If
         ' A missing session value compares equal to "" here, so the user label keeps its markup
