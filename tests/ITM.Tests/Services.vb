@@ -57,13 +57,11 @@ Public Module Services
 
     ''' <summary>Starts an X server (Xvfb) for the installer's dialog, once.</summary>
     Private Function StartDisplay() As String
-        Dim number As Integer = 100 + Process.GetCurrentProcess().Id Mod 500
-        If Not File.Exists($"/tmp/.X11-unix/X{number}") Then
-            Dim xvfb As Process = Process.Start("Xvfb", $":{number} -nolisten tcp")
+        Static number As String
+        If number Is Nothing Then
+            Dim xvfb As Process = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 -nolisten tcp") With {.RedirectStandardOutput = True})
             AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() xvfb.Kill()
-            Do Until File.Exists($"/tmp/.X11-unix/X{number}")
-                Threading.Thread.Sleep(100)
-            Loop
+            number = xvfb.StandardOutput.ReadLine()
         End If
         Return ":" & number
     End Function
@@ -80,6 +78,7 @@ Public Module Services
             Dim errors = p.StandardError.ReadToEndAsync()
             Dim output As String = p.StandardOutput.ReadToEndAsync().Result
             If Not p.WaitForExit(180000) Then p.Kill(True)
+            File.AppendAllText(Path.Combine(DataDir, "installer.log"), output & errors.Result)
             Return output & errors.Result
         End Using
     End Function
