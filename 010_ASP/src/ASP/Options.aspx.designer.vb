@@ -79,20 +79,21 @@ Public Class options_aspx
         dsUsers.ConflictDetection = ConflictOptions.CompareAllValues
         dsUsers.UpdateCommand = "UPDATE [Users] SET [FirstName] = @FirstName, [LastName] = @LastName, [Tel] = @Tel, [Email] = @Email WHERE [ID] = @original_ID"
         AddUpdateParameters(dsUsers.UpdateParameters)
+        dsUsers.SelectParameters.Clear() ' Mono's SqlDataSourceView.LoadViewState needs the collection made before postback
         dsUsers.ConnectionString = Convert.ToString(ConnectionStringsExpressionBuilder.GetConnectionString("IssueTrackingConnectionString"), CultureInfo.CurrentCulture)
         Return dsUsers
     End Function
 
     Private Sub AddUpdateParameters(parameters As ParameterCollection)
-        parameters.Add("FirstName", TypeCode.String)
-        parameters.Add("LastName", TypeCode.String)
-        parameters.Add("Tel", TypeCode.String)
-        parameters.Add("Email", TypeCode.String)
-        parameters.Add("original_ID", TypeCode.Int32)
-        parameters.Add("original_FirstName", TypeCode.String)
-        parameters.Add("original_LastName", TypeCode.String)
-        parameters.Add("original_Tel", TypeCode.String)
-        parameters.Add("original_Email", TypeCode.String)
+        parameters.Add("FirstName", TypeCode.String, Nothing)
+        parameters.Add("LastName", TypeCode.String, Nothing)
+        parameters.Add("Tel", TypeCode.String, Nothing)
+        parameters.Add("Email", TypeCode.String, Nothing)
+        parameters.Add("original_ID", TypeCode.Int32, Nothing)
+        parameters.Add("original_FirstName", TypeCode.String, Nothing)
+        parameters.Add("original_LastName", TypeCode.String, Nothing)
+        parameters.Add("original_Tel", TypeCode.String, Nothing)
+        parameters.Add("original_Email", TypeCode.String, Nothing)
     End Sub
 
     Private Function BuildLoginLabel() As ASPxLabel
