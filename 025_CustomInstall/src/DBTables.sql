@@ -28,30 +28,6 @@ CREATE TABLE [ProjectMembers] (
     [Member] bit NOT NULL DEFAULT (1)
 );
 
--- One row per version: TaskID is the task number, VerID its version.
-CREATE TABLE [Tasks] (
-    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    [TaskID] int NOT NULL,
-    [VerID] int NOT NULL,
-    [Title] nvarchar(255) NULL,
-    [TypeID] int NULL,
-    [PriorityID] int NULL,
-    [StatusID] int NULL,
-    [ReasonID] int NULL,
-    [AssignedToID] int NULL,
-    [CreatedByID] int NULL,
-    [Date] datetime NULL,
-    [Description] nvarchar(max) NULL,
-    [StartDate] datetime NULL,
-    [EndDate] datetime NULL,
-    [Deleted] bit NOT NULL DEFAULT (0),
-    [Closed] bit NOT NULL DEFAULT (0),
-    [RemainderDate] datetime NULL,
-    [SendEmail] bit NOT NULL DEFAULT (0),
-    [IsForward] bit NOT NULL DEFAULT (0),
-    [ProjectID] int NULL
-);
-
 CREATE TABLE [TaskTypes] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Name] nvarchar(128) NOT NULL,
@@ -73,6 +49,30 @@ CREATE TABLE [TaskStatuses] (
 CREATE TABLE [AssignReasons] (
     [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [Name] nvarchar(128) NOT NULL,
+    [ProjectID] int NULL
+);
+
+-- One row per version: TaskID is the task number, VerID its version.
+CREATE TABLE [Tasks] (
+    [ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [TaskID] int NOT NULL,
+    [VerID] int NOT NULL,
+    [Title] nvarchar(255) NULL,
+    [TypeID] int NULL REFERENCES [TaskTypes] ([ID]),
+    [PriorityID] int NULL REFERENCES [TaskPriorities] ([ID]),
+    [StatusID] int NULL REFERENCES [TaskStatuses] ([ID]),
+    [ReasonID] int NULL REFERENCES [AssignReasons] ([ID]),
+    [AssignedToID] int NULL,
+    [CreatedByID] int NULL,
+    [Date] datetime NULL,
+    [Description] nvarchar(max) NULL,
+    [StartDate] datetime NULL,
+    [EndDate] datetime NULL,
+    [Deleted] bit NOT NULL DEFAULT (0),
+    [Closed] bit NOT NULL DEFAULT (0),
+    [RemainderDate] datetime NULL,
+    [SendEmail] bit NOT NULL DEFAULT (0),
+    [IsForward] bit NOT NULL DEFAULT (0),
     [ProjectID] int NULL
 );
 
