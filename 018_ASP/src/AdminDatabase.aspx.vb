@@ -110,7 +110,7 @@ Public Class AdminDatabase
             Dim conn As SqlConnection = New SqlConnection(SQLexec.GetConnectionString)
             Dim ds As New DataSet
             Dim newds As New DataSet
-            Using stream As FileStream = File.Open(Server.MapPath("~/Downloads/BackUp/" & Path.GetFileName(fileRestore)), FileMode.OpenOrCreate)
+            Using stream As FileStream = File.Open(Server.MapPath("~/Downloads/BackUp/" & Path.GetFileName(fileRestore)), FileMode.Open)
                 Dim buffer((stream.Length + 1) - 1) As Byte
                 stream.Read(buffer, 0, buffer.Length)
                 Dim var As Byte
@@ -142,6 +142,7 @@ Public Class AdminDatabase
                         NewDataSet.Rows.Add(newRow)
                         NewDataSet = Nothing
                         builder = New SqlCommandBuilder(adapter)
+                        ReseedFor(currentRow, conn)
                         Try
                             adapter.Update(newds, currentTable.TableName)
                         Catch ex As Exception
@@ -163,6 +164,7 @@ Public Class AdminDatabase
                 NewDataSet.Rows.Add(newRow)
                 NewDataSet = Nothing
                 builder = New SqlCommandBuilder(adapter)
+                ReseedFor(currentRow, conn)
                 Try
                     adapter.Update(newds, dt.TableName)
                 Catch ex As Exception
@@ -174,6 +176,17 @@ Public Class AdminDatabase
         Catch ex As FileNotFoundException
             lblAcnowledge.Text = "Back Up does not exists!"
             lblAcnowledge.ForeColor = Color.Red
+        End Try
+    End Sub
+
+    ' SqlCommandBuilder leaves the identity column out of its INSERT: reseed so the row gets its backed-up ID again.
+    Private Sub ReseedFor(ByVal row As DataRow, ByVal conn As SqlConnection)
+        If Not TypeOf row("ID") Is Integer Then Return
+        Dim cmd As New SqlCommand("DBCC CHECKIDENT ([" & row.Table.TableName.Replace("]", "]]") & "], reseed, @ID)", conn)
+        cmd.Parameters.AddWithValue("@ID", CInt(row("ID")) - 1)
+        Try
+            cmd.ExecuteNonQuery()
+        Catch ex As SqlException ' a table whose ID is no identity (Settings)
         End Try
     End Sub
 

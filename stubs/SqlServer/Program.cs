@@ -421,7 +421,7 @@ sealed class Session
                     var c = Sql();
                     var table = Schema.Load(c).Tables.Keys.FirstOrDefault(k => k.Equals(args[0].Text, StringComparison.OrdinalIgnoreCase))
                         ?? throw new SqlErr(2501, $"Cannot find a table or object with the name \"{args[0].Text}\".");
-                    long seed = args.Count > 2 ? long.Parse(args[2].Text) : Schema.Scalar(c, $"SELECT IFNULL(MAX(rowid), 0) FROM \"{table}\"");
+                    long seed = args.Count > 2 ? (args[2].Kind == K.Par ? Convert.ToInt64(pars[args[2].Text]) : long.Parse(args[2].Text)) : Schema.Scalar(c, $"SELECT IFNULL(MAX(rowid), 0) FROM \"{table}\"");
                     using var cmd = new SqliteCommand("DELETE FROM sqlite_sequence WHERE name = @t; INSERT INTO sqlite_sequence (name, seq) VALUES (@t, @s)", c);
                     cmd.Parameters.AddWithValue("@t", table);
                     cmd.Parameters.AddWithValue("@s", seed);
