@@ -173,4 +173,17 @@ Public Class Browser
         Next
         Return Load(client.PostAsync(Url, New Net.Http.FormUrlEncodedContent(form)).Result)
     End Function
+
+    ''' <summary>Posts the current page's form as multipart/form-data with one file in the given file input.</summary>
+    Public Function PostFile(ByVal input As String, ByVal fileName As String, ByVal content As Byte(), ByVal fields As Dictionary(Of String, String)) As String
+        Dim form As New Net.Http.MultipartFormDataContent()
+        For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(Html, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
+            form.Add(New Net.Http.StringContent(Net.WebUtility.HtmlDecode(m.Groups(2).Value)), m.Groups(1).Value)
+        Next
+        For Each pair In fields
+            form.Add(New Net.Http.StringContent(pair.Value), pair.Key)
+        Next
+        form.Add(New Net.Http.ByteArrayContent(content), input, fileName)
+        Return Load(client.PostAsync(Url, form).Result)
+    End Function
 End Class
