@@ -4,9 +4,11 @@ Imports System.Web
 Imports DevExpress.Web.ASPxEditors
 Imports System.Data.SqlClient
 Imports DevExpress.XtraReports.UI
+Imports Globalization = System.Globalization
 
 Partial Public Class Reports
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     Protected Shadows ReadOnly Property Profile() As System.Web.Profile.DefaultProfile
         Get
@@ -39,7 +41,7 @@ Partial Public Class Reports
 
             ' Index 1 uses the XtraReportSerialization2 report. Any other index, including no
             ' selection, uses the XtraReportSerialization one.
-            If cbDetails.SelectedIndex = 1 Then 'Show less details
+            If cbDetails.SelectedIndex = 1 Then 'Show more details
                 Dim rep As New XtraReportSerialization2.xtraReport2
                 rep.DataAdapter = da
                 rep.DataSource = dt
@@ -66,7 +68,7 @@ Partial Public Class Reports
                     lblNoData.Visible = False
                 End If
 
-            Else 'Show more details
+            Else 'Show less details
                 Dim rep As New XtraReportSerialization.xtraReport2
                 rep.DataAdapter = da
                 rep.DataSource = dt

@@ -497,6 +497,7 @@ namespace DevExpress.Web.ASPxEditors
         public ListEditItem this[int index] { get { return (ListEditItem)List[index]; } }
         public void Add(ListEditItem item) { List.Add(item); }
         public int IndexOf(ListEditItem item) { return List.IndexOf(item); }
+        public void Move(int oldIndex, int newIndex) { object item = List[oldIndex]; List.RemoveAt(oldIndex); List.Insert(newIndex, item); }
 
         // Value match as text, so Integer 5 finds the item bound from the number 5 or the text "5".
         internal int IndexOfValue(object value)
@@ -537,6 +538,7 @@ namespace DevExpress.Web.ASPxEditors
         readonly EditButtonStyle buttonStyle = new EditButtonStyle();
         readonly ComboBoxClientSideEvents clientSideEvents = new ComboBoxClientSideEvents();
         static readonly object EventSelectedIndexChanged = new object();
+        static readonly object EventDataBound = new object();
         bool bound, binding;
 
         public ASPxComboBox() : base(HtmlTextWriterTag.Select) { }
@@ -548,8 +550,10 @@ namespace DevExpress.Web.ASPxEditors
         public bool AutoPostBack { get; set; }
         public bool EnableCallbackMode { get; set; }
         public EditButtonStyle ButtonStyle { get { return buttonStyle; } }
+        public ImageProperties LoadingPanelImage { get; } = new ImageProperties();
         public ComboBoxClientSideEvents ClientSideEvents { get { return clientSideEvents; } }
         public event EventHandler SelectedIndexChanged { add { Events.AddHandler(EventSelectedIndexChanged, value); } remove { Events.RemoveHandler(EventSelectedIndexChanged, value); } }
+        public event EventHandler DataBound { add { Events.AddHandler(EventDataBound, value); } remove { Events.RemoveHandler(EventDataBound, value); } }
 
         public ListEditItemCollection Items { get { EnsureItems(); return items; } }
 
@@ -621,6 +625,8 @@ namespace DevExpress.Web.ASPxEditors
                 bound = true;
             }
             finally { binding = false; }
+            var dataBound = (EventHandler)Events[EventDataBound];
+            if (dataBound != null) dataBound(this, EventArgs.Empty);
         }
 
         // View state: the base state and, for bound items, their texts and values.

@@ -3,6 +3,7 @@ Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
 Imports DevExpress.Web.ASPxClasses
 Imports DevExpress.Web.ASPxEditors
+Imports ValidationSettings = DevExpress.Web.ASPxEditors.ValidationSettings
 Imports DevExpress.XtraReports.Web
 
 Namespace ASP
