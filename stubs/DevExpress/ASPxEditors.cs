@@ -15,7 +15,7 @@ using DevExpress.Web.ASPxClasses;
 namespace DevExpress.Web.ASPxEditors
 {
     public enum ErrorDisplayMode { ImageWithText, ImageWithTooltip, Text }
-    public enum EditFormat { Date, Custom }
+    public enum EditFormat { Date, DateTime, Custom }
     public enum SpinEditNumberType { Float }
 
     public class ASPxEditBase : ASPxWebControl
@@ -281,6 +281,12 @@ namespace DevExpress.Web.ASPxEditors
         public bool EncodeHtml { get; set; }
         public bool Password { get; set; }
         public string DisplayFormatString { get; set; }
+    }
+
+    public class DateEditProperties
+    {
+        public string DisplayFormatString { get; set; }
+        public EditFormat EditFormat { get; set; }
     }
 
     public class ASPxTextBox : ASPxTextEdit

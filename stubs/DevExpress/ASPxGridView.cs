@@ -56,6 +56,7 @@ namespace DevExpress.Web.ASPxGridView
         public bool ShowTitlePanel { get; set; }
         public bool ShowColumnHeaders { get; set; }
         public bool ShowGroupButtons { get; set; }
+        public bool ShowPreview { get; set; }
         public GridViewStatusBarMode ShowStatusBar { get; set; }
     }
 
@@ -88,6 +89,9 @@ namespace DevExpress.Web.ASPxGridView
     {
         [TemplateContainer(typeof(GridViewEditFormTemplateContainer), BindingDirection.TwoWay)]
         public ITemplate EditForm { get; set; }
+
+        [TemplateContainer(typeof(GridViewDataItemTemplateContainer))]
+        public ITemplate PreviewRow { get; set; }
     }
 
     public class GridViewColumn
@@ -182,8 +186,14 @@ namespace DevExpress.Web.ASPxGridView
 
     public class GridViewDataDateColumn : GridViewDataColumn
     {
+        readonly DateEditProperties propertiesDateEdit = new DateEditProperties();
+        public DateEditProperties PropertiesDateEdit { get { return propertiesDateEdit; } }
+
         internal override string DisplayText(object value)
         {
+            string format = PropertiesDateEdit.DisplayFormatString;
+            if (!string.IsNullOrEmpty(format) && value is DateTime)
+                return string.Format(CultureInfo.CurrentCulture, format.Contains("{0") ? format : "{0:" + format + "}", value);
             return value is DateTime ? ((DateTime)value).ToString("d", CultureInfo.CurrentCulture) : base.DisplayText(value);
         }
         internal override ASPxEdit CreateEditor() { return new ASPxDateEdit(); }
@@ -266,6 +276,7 @@ namespace DevExpress.Web.ASPxGridView
         GridViewEditFormTemplateContainer editForm;
         List<object> rows;                      // rows of the current page, when bound this request
         readonly Dictionary<int, GridViewDataItemTemplateContainer> cells = new Dictionary<int, GridViewDataItemTemplateContainer>();
+        readonly Dictionary<int, GridViewDataItemTemplateContainer> previews = new Dictionary<int, GridViewDataItemTemplateContainer>();
         bool requiresDataBinding, bindEditForm;
         OrderedDictionary newRowValues;
         string errorText;
@@ -276,6 +287,7 @@ namespace DevExpress.Web.ASPxGridView
         public object DataSource { get; set; }
         public string DataMember { get; set; }
         public string KeyFieldName { get; set; }
+        public string PreviewFieldName { get; set; }
         public bool AutoGenerateColumns { get; set; }
         public bool EnableCallBacks { get; set; }
         public bool EncodeHtml { get; set; }
@@ -379,6 +391,15 @@ namespace DevExpress.Web.ASPxGridView
                     container.DataBind();
                     cells[r * visible.Count + c] = container;
                 }
+            previews.Clear();
+            for (int r = 0; Settings.ShowPreview && Templates.PreviewRow != null && r < rows.Count; r++)
+            {
+                var container = new GridViewDataItemTemplateContainer(rows[r], first + r) { ID = "p" + r };
+                Templates.PreviewRow.InstantiateIn(container);
+                rowsHolder.Controls.Add(container);
+                container.DataBind();
+                previews[r] = container;
+            }
 
             if (bindEditForm)
             {
@@ -666,6 +687,12 @@ namespace DevExpress.Web.ASPxGridView
                     RenderCell(writer, () => RenderDataCell(writer, visible[col], shown[row], row, row * visible.Count + col));
                 }
                 writer.RenderEndTag();
+                // The preview row under each row: the PreviewRow template, or the PreviewFieldName text.
+                GridViewDataItemTemplateContainer preview;
+                int shownRow = r;
+                if (previews.TryGetValue(r, out preview)) RenderFullRow(writer, span, () => preview.RenderControl(writer));
+                else if (Settings.ShowPreview && !string.IsNullOrEmpty(PreviewFieldName))
+                    RenderFullRow(writer, span, () => writer.Write(HttpUtility.HtmlEncode(Convert.ToString(DataBinder.GetPropertyValue(shown[shownRow], PreviewFieldName), CultureInfo.CurrentCulture))));
             }
             if (shown.Count == 0 && !(editForm != null && IsNewRowEditing))
                 RenderFullRow(writer, span, () =>

@@ -8,7 +8,7 @@ using DevExpress.Web.ASPxClasses;
 namespace DevExpress.Web.ASPxPopupControl
 {
     public enum CloseAction { CloseButton }
-    public enum PopupHorizontalAlign { WindowCenter }
+    public enum PopupHorizontalAlign { WindowCenter, OutsideRight }
     public enum PopupVerticalAlign { WindowCenter }
 
     public class PopupWindowStyle : AppearanceStyleBase { }
