@@ -350,6 +350,7 @@ sealed class Session
         sq.Open();
         sq.CreateFunction<object, object>("tsql_date", Tsql.ToIso, true);
         sq.CreateFunction<object, object>("tsql_bit", Tsql.ToBit, true);
+        sq.CreateFunction<object, object>("tsql_int", Tsql.ToInt, true);
         raw.sqlite3_exec(sq.Handle, "BEGIN");
         return sq;
     }

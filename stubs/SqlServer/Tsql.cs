@@ -195,6 +195,9 @@ static class Tsql
     public static object ToIso(object v) =>
         v is string s && s.Length >= 6 && DateTime.TryParse(s, US, DateTimeStyles.AllowWhiteSpaces, out var d) ? Iso(d) : v;
 
+    // '' (or blanks) into an int column is 0 in SQL Server; SQLite would keep the text.
+    public static object ToInt(object v) => v is string s && s.Trim().Length == 0 ? 0L : v;
+
     public static object ToBit(object v) => v is string s ? (s.Trim().ToLowerInvariant() switch { "true" => 1L, "false" => 0L, _ => v }) : v;
 
     static List<Tok> StripDbo(List<Tok> l)
@@ -384,13 +387,13 @@ static class Tsql
                 if (pu == "@@IDENTITY") { Put("last_insert_rowid()"); continue; }
                 if (pu == "@@ROWCOUNT") { Put("changes()"); continue; }
                 var c = Ctx(i); var k = c == null ? null : KindOf(c);
-                Put(k == "bit" ? "tsql_bit(" + t.Text + ")" : k == "datetime" ? "tsql_date(" + t.Text + ")" : t.Text);
+                Put(k == "bit" ? "tsql_bit(" + t.Text + ")" : k == "datetime" ? "tsql_date(" + t.Text + ")" : k is "int" or "bigint" ? "tsql_int(" + t.Text + ")" : t.Text);
                 continue;
             }
             if (t.Kind == K.Str)
             {
                 var c = Ctx(i); var k = c == null ? defKind : KindOf(c);
-                object v = k == "bit" ? ToBit(t.Text) : k == "datetime" ? ToIso(t.Text) : t.Text;
+                object v = k == "bit" ? ToBit(t.Text) : k == "datetime" ? ToIso(t.Text) : k is "int" or "bigint" ? ToInt(t.Text) : t.Text;
                 Put(v is long n ? n.ToString() : new Tok(K.Str, (string)v).ToString());
                 continue;
             }
