@@ -55,6 +55,7 @@ Public Class _default_aspx
         dsTasks = dataSource
         dataSource.TemplateControl = Me
         dataSource.ID = "dsTasks"
+        dataSource.SelectParameters.Clear() ' Mono 6.8's SqlDataSourceView.LoadViewState throws on postback for parameters added in code unless touched here
         ' With CompareAllValues, old values are passed to update or delete commands as parameters
         ' named by the format below, for example original_Title.
         dataSource.ConflictDetection = ConflictOptions.CompareAllValues

@@ -52,6 +52,7 @@ Namespace ASP
             Me.dsTasks = ctrl
             ctrl.TemplateControl = Me
             ctrl.ID = "dsTasks"
+            ctrl.SelectParameters.Clear() ' Mono 6.8's SqlDataSourceView.LoadViewState throws on postback for parameters added in code unless touched here
             ctrl.ConflictDetection = ConflictOptions.CompareAllValues
             ctrl.OldValuesParameterFormatString = "original_{0}"
             ' The derived table t1 holds the highest VerID for each TaskID. Joining on both VerID
