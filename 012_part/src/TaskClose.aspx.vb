@@ -64,7 +64,7 @@ Public Class TaskClose
             SQLexec.dbLogToDB(Session("TaskID"), "Task closed!", "Current Status `[TaskStatuses:" & e.NewValues("StatusID") & "]`" & vbLf & " " & vbLf & txtNotes.Text, CInt(CDbl(SQLexec.Read("select max(VerID) from Tasks where TaskID = " & pTaskID.ToString(System.Globalization.CultureInfo.InvariantCulture))) + 1))
             Dim pCurrentUser As String = Session("currentUser")
             If Session("SelectedUser") IsNot Nothing Then pCurrentUser = Session("SelectedUser")
-            SQLexec.dbInsert(Session("currentTaskID"), "TaskID", "VerID", e.NewValues("Title"), "TypeID", "PriorityID", "StatusID", "ReasonID", pCurrentUser, Session("currentUser"), e.NewValues("Description"), "StartDate", "EndDate", 0, 1, "RemainderDate", "SendEmail", "IsForward")
+            SQLexec.dbInsert(Session("currentTaskID"), "TaskID", "VerID", e.NewValues("Title"), "TypeID", "PriorityID", "StatusID", "ReasonID", pCurrentUser, Session("currentUser"), Replace(e.NewValues("Description"), "<br />", vbLf), "StartDate", "EndDate", 0, 1, "RemainderDate", "SendEmail", "IsForward")
         Catch ex As Exception
         End Try
 

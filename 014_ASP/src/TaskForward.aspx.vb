@@ -81,7 +81,7 @@ Public Class TaskForward
         'add forward task
         SQLexec.dbInsert(Session("currentTaskID"), "TaskID", "VerID", e.NewValues("Title"), "TypeID", _
                           "PriorityID", "StatusID", e.NewValues("ReasonID"), cmbBoxForwardTo.Value, _
-                                    Session("currentUser"), e.NewValues("Description"), "StartDate", "EndDate", _
+                                    Session("currentUser"), Replace(e.NewValues("Description"), "<br />", vbLf), "StartDate", "EndDate", _
                                                0, 0, "RemainderDate", "SendEmail", "IsForward")
 
         ' Flags every row sharing this TaskID, not just one version.

@@ -69,7 +69,7 @@ Public Class TaskStatus
 
             End If
             If e.NewValues("StatusID") <> e.OldValues("StatusID") Or e.NewValues("StartDate") <> e.OldValues("StartDate") Or e.NewValues("EndDate") <> e.OldValues("EndDate") Then
-                SQLexec.dbInsert(Session("currentTaskID"), "TaskID", "VerID", e.NewValues("Title"), "TypeID", "PriorityID", e.NewValues("StatusID"), "ReasonID", ProfileSUser, Session("currentUser"), e.NewValues("Description"), e.NewValues("StartDate"), e.NewValues("EndDate"), False, False, "RemainderDate", "SendEmail", "IsForward")
+                SQLexec.dbInsert(Session("currentTaskID"), "TaskID", "VerID", e.NewValues("Title"), "TypeID", "PriorityID", e.NewValues("StatusID"), "ReasonID", ProfileSUser, Session("currentUser"), Replace(e.NewValues("Description"), "<br />", vbLf), e.NewValues("StartDate"), e.NewValues("EndDate"), False, False, "RemainderDate", "SendEmail", "IsForward")
             End If
 
 

@@ -107,10 +107,7 @@ Public Class SQLexec
 	''' Проверяет строку на наличие специальных символов, функция возвращает Строку
 	''' </summary>
 	Public Shared Function ConvertStr(ByVal inputStr As String) As String
-		Dim strLookFor As String = "'"
-		Dim strReplaceTo As String = "''"
-
-		Dim strResult As String = inputStr.Replace(strLookFor, strReplaceTo) 'Call Method.
+		Dim strResult As String = inputStr 'its callers pass the text on as a SQL parameter: quotes stay as typed
 
 		If strResult.Length = 0 Then
 			Return "N/A"
