@@ -43,8 +43,8 @@ Namespace ASP
                 "HistoryLog.LogDate, HistoryLog.Comment, (Substring(HistoryLog.Comment, 0, 150) ) as ShortComment, HistoryLog.TaskVer, Tasks.CreatedByID," & vbCrLf & _
                 "FirstName + ' ' + LastName as Who" & vbCrLf & _
                 "FROM         HistoryLog , Tasks, Users"
-            ' Mono 6.8's SqlDataSourceView.LoadViewState throws on postback after Page_Load added parameters; touching them here avoids it.
-            dataSource.SelectParameters.Clear()
+            ' Page_Load adds the select parameters on every request: Mono 6.8 restores them from view state broken (a NullReferenceException on select).
+            dataSource.EnableViewState = False
             dataSource.ConnectionString = Convert.ToString(ConnectionStringsExpressionBuilder.GetConnectionString("IssueTrackingConnectionString"), CultureInfo.CurrentCulture)
             Return dataSource
         End Function
@@ -56,7 +56,7 @@ Namespace ASP
             dataSource.ID = "dsTasks"
             dataSource.OldValuesParameterFormatString = "original_{0}"
             dataSource.SelectCommand = "SELECT Tasks.ID, Tasks.TaskID, Tasks.VerID, Tasks.Title, Tasks.StatusID, Tasks.CreatedByID, Tasks.Date, Tasks.Description, Tasks.StartDate, Tasks.EndDate, Users.FirstName + ' ' + Users.LastName AS AssignedTo FROM Tasks INNER JOIN Users ON Tasks.AssignedToID = Users.ID"
-            dataSource.SelectParameters.Clear()
+            dataSource.EnableViewState = False
             dataSource.ConnectionString = Convert.ToString(ConnectionStringsExpressionBuilder.GetConnectionString("IssueTrackingConnectionString"), CultureInfo.CurrentCulture)
             Return dataSource
         End Function
