@@ -145,7 +145,7 @@ Public Class Browser
     End Sub
 
     Private Function Load(ByVal response As Net.Http.HttpResponseMessage) As String
-        Url = response.RequestMessage.RequestUri.AbsolutePath
+        Url = response.RequestMessage.RequestUri.PathAndQuery
         Html = response.Content.ReadAsStringAsync().Result
         Return Html
     End Function
@@ -172,5 +172,18 @@ Public Class Browser
             form(pair.Key) = pair.Value
         Next
         Return Load(client.PostAsync(Url, New Net.Http.FormUrlEncodedContent(form)).Result)
+    End Function
+
+    ''' <summary>Posts the current page's form as multipart/form-data with one chosen file, as for a file input.</summary>
+    Public Function PostFile(ByVal fields As Dictionary(Of String, String), ByVal fileField As String, ByVal fileName As String, ByVal content As Byte()) As String
+        Dim form As New Net.Http.MultipartFormDataContent()
+        For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(Html, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
+            If Not fields.ContainsKey(m.Groups(1).Value) Then form.Add(New Net.Http.StringContent(Net.WebUtility.HtmlDecode(m.Groups(2).Value)), m.Groups(1).Value)
+        Next
+        For Each pair In fields
+            form.Add(New Net.Http.StringContent(pair.Value), pair.Key)
+        Next
+        form.Add(New Net.Http.ByteArrayContent(content), fileField, fileName)
+        Return Load(client.PostAsync(Url, form).Result)
     End Function
 End Class
