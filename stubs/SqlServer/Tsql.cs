@@ -189,7 +189,8 @@ static class Tsql
 
     public static bool IsStart(Tok t) => t.Kind == K.Word && Starts.Contains(t.Text);
 
-    public static string Iso(DateTime d) => d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture);
+    // Milliseconds kept when there are any, as SQL Server's datetime does (log rows ordered by time).
+    public static string Iso(DateTime d) => d.ToString(d.Ticks % TimeSpan.TicksPerSecond == 0 ? "yyyy-MM-dd HH:mm:ss" : "yyyy-MM-dd HH:mm:ss.fff", CultureInfo.InvariantCulture);
 
     // A date written as text in the site's culture (en-US) or as ISO, turned into ISO.
     public static object ToIso(object v) =>
