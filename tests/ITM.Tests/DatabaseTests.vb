@@ -30,6 +30,8 @@ Public Class DatabaseTests
         browser.Url = "/AdminDatabase.aspx?Restore=" & Uri.EscapeDataString(file)
         Assert.Contains("Restore Successfully Finished.", browser.Post(New Dictionary(Of String, String)))
         Assert.Equal(before, Message(browser))
+        browser.Url = "/AdminDatabase.aspx?Delete=" & Uri.EscapeDataString(file)
+        browser.Post(New Dictionary(Of String, String))
     End Sub
 
     <Fact>

@@ -11,6 +11,7 @@ Public Class InstallerTests
 
     <Fact>
     Public Sub UninstallDropsTheDatabaseAndInstallCreatesIt()
+        StopSite()
         EnsureInstalled()
 
         RunInstaller(True)

@@ -106,6 +106,14 @@ Public Module Site
     Public Const Port As Integer = 8090
     Private started As Boolean
 
+    ''' <summary>Stops the site (its database connections close with it); the next browser starts it again.</summary>
+    Public Sub StopSite()
+        If Not started Then Return
+        Dim run As String = Path.Combine(DataDir, "run")
+        Process.Start("bash", $"-c ""kill $(cat {run}/nginx.pid) $(cat {run}/fastcgi.pid); sleep 1""").WaitForExit()
+        started = False
+    End Sub
+
     Public Sub StartSite()
         If started Then Return
         EnsureInstalled()
@@ -117,8 +125,7 @@ Public Module Site
         Using p As Process = Process.Start(info)
             p.WaitForExit()
         End Using
-        AddHandler AppDomain.CurrentDomain.ProcessExit,
-            Sub() Process.Start("bash", $"-c ""kill $(cat {run}/nginx.pid) $(cat {run}/fastcgi.pid)""").WaitForExit()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf StopSite
         Using client As New Net.Http.HttpClient()
             For i As Integer = 1 To 120
                 Try
@@ -144,7 +151,7 @@ Public Class Browser
     End Sub
 
     Private Function Load(ByVal response As Net.Http.HttpResponseMessage) As String
-        Url = response.RequestMessage.RequestUri.AbsolutePath
+        Url = response.RequestMessage.RequestUri.PathAndQuery
         Html = response.Content.ReadAsStringAsync().Result
         Return Html
     End Function
@@ -155,10 +162,16 @@ Public Class Browser
 
     ''' <summary>Logs in through Login.aspx as a user does; the seeded project "master" has ID 1.</summary>
     Public Function LogIn(Optional ByVal user As String = "admin", Optional ByVal password As String = "admin23", Optional ByVal projectID As String = "1") As String
-        [Get]("Login.aspx")
-        Return Post(New Dictionary(Of String, String) From {
-            {"ctl00$ContentPlaceHolder1$tbUser", user}, {"ctl00$ContentPlaceHolder1$tbPass", password},
-            {"ctl00$ContentPlaceHolder1$cbProject", projectID}, {"ctl00$ContentPlaceHolder1$btnLogIn", "LogIn"}})
+        ' The trial check (AppLicenses.IsExpired) compares a random task's date with task 2's, so it refuses a
+        ' non-admin now and then while the tasks are of one day; Login.aspx then sends to LogIn.aspx. Try again.
+        For attempt As Integer = 1 To 20
+            [Get]("Login.aspx")
+            Post(New Dictionary(Of String, String) From {
+                {"ctl00$ContentPlaceHolder1$tbUser", user}, {"ctl00$ContentPlaceHolder1$tbPass", password},
+                {"ctl00$ContentPlaceHolder1$cbProject", projectID}, {"ctl00$ContentPlaceHolder1$btnLogIn", "LogIn"}})
+            If Url <> "/LogIn.aspx" Then Exit For
+        Next
+        Return Html
     End Function
 
     ''' <summary>Posts the current page's form back with its hidden fields, the given fields and the clicked control.</summary>

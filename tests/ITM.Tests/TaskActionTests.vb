@@ -7,6 +7,14 @@ Public Class TaskActionTests
     Private Const P As String = "ctl00$ContentPlaceHolder1$"
     Private Const F As String = P & "dvEdit$"
 
+    ''' <summary>Each test starts with no tasks, so that its own are on the list's first page and their numbers are new.</summary>
+    Public Sub New()
+        EnsureInstalled()
+        For Each table As String In {"Tasks", "HistoryLog", "Downloads"}
+            ReadDatabase("DELETE FROM " & table)
+        Next
+    End Sub
+
     ''' <summary>Creates a task through NewTask.aspx and opens it in TaskDescription.aspx; returns its title.</summary>
     Private Shared Function OpenNewTask(ByVal browser As Browser) As String
         Dim title As String = "Action " & Guid.NewGuid().ToString("N").Substring(0, 10)

@@ -6,6 +6,14 @@ Public Class TaskTests
     Private Const P As String = "ctl00$ContentPlaceHolder1$"
     Private Const F As String = P & "dvEdit$"
 
+    ''' <summary>Each test starts with no tasks, so that its own are on the list's first page and their numbers are new.</summary>
+    Public Sub New()
+        EnsureInstalled()
+        For Each table As String In {"Tasks", "HistoryLog", "Downloads"}
+            ReadDatabase("DELETE FROM " & table)
+        Next
+    End Sub
+
     Private Shared Function Unique(ByVal prefix As String) As String
         Return prefix & Guid.NewGuid().ToString("N").Substring(0, 10)
     End Function
