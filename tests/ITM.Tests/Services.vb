@@ -74,13 +74,18 @@ Public Module Services
             .WorkingDirectory = InstallDir, .RedirectStandardOutput = True, .RedirectStandardError = True}
         info.Environment("MONO_IOMAP") = "all"
         info.Environment("DISPLAY") = StartDisplay()
-        Using p As Process = Process.Start(info)
-            Dim errors = p.StandardError.ReadToEndAsync()
-            Dim output As String = p.StandardOutput.ReadToEndAsync().Result
-            If Not p.WaitForExit(180000) Then p.Kill(True)
-            File.AppendAllText(Path.Combine(DataDir, "installer.log"), output & errors.Result)
-            Return output & errors.Result
-        End Using
+        ' A display that Xvfb has just opened is now and then refused to the first client: run again then.
+        For attempt As Integer = 1 To 5
+            Using p As Process = Process.Start(info)
+                Dim errors = p.StandardError.ReadToEndAsync()
+                Dim output As String = p.StandardOutput.ReadToEndAsync().Result & errors.Result
+                If Not p.WaitForExit(180000) Then p.Kill(True)
+                File.AppendAllText(Path.Combine(DataDir, "installer.log"), output)
+                If Not output.Contains("Could not open display") Then Return output
+            End Using
+            Threading.Thread.Sleep(1000)
+        Next
+        Return ""
     End Function
 
     ''' <summary>Installs the database unless it is there already.</summary>
