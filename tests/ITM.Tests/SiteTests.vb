@@ -3,7 +3,7 @@ Imports Xunit
 Public Class SiteTests
     <Fact>
     Public Sub EveryPageSendsAVisitorWithNoSessionToLogin()
-        For Each page As String In {"Default", "NewTask", "TaskDescription", "TaskStatus", "TaskForward", "Search", "Reports", "Options",
+        For Each page As String In {"Default", "NewTask", "TaskDescription", "TaskStatus", "TaskForward", "TaskClose", "TaskDelete", "TaskHistory", "Search", "Reports", "Options",
                                     "ChangePass", "AdminProjects", "AdminUsers", "AdminOptions", "AdminMessages", "AdminSession", "AdminDatabase"}
             Dim browser As New Browser()
             browser.Get(page & ".aspx")
