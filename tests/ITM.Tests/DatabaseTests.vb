@@ -50,8 +50,7 @@ Public Class DatabaseTests
     <Fact>
     Public Sub NonAdminIsSentToTheTaskList()
         Dim browser As New Browser()
-        ReadDatabase("INSERT INTO Users (FirstName, LastName, Logon, Pass, Email, Admin, Active) SELECT 'Plain', 'User', 'plainuser', Pass, 'plainuser@example.com', 0, 1 FROM Users WHERE Logon = 'admin'")
-        ReadDatabase("INSERT INTO ProjectMembers (UserID, ProjectID, Member) SELECT ID, 1, 1 FROM Users WHERE Logon = 'plainuser'")
+        AddUser("plainuser")
         browser.LogIn("plainuser")
         browser.Get("AdminDatabase.aspx")
         Assert.Equal("/Default.aspx", browser.Url)

@@ -93,6 +93,18 @@ Public Module Services
         If Not File.Exists(DatabaseFile) Then RunInstaller(False)
     End Sub
 
+    ''' <summary>
+    ''' Adds a non-admin user with the admin's password (admin23) unless it is there, a member of project
+    ''' master or not (the tests' own set-up; AdminTests adds users through AdminUsers.aspx); returns its ID.
+    ''' </summary>
+    Public Function AddUser(ByVal logon As String, Optional ByVal member As Boolean = True, Optional ByVal firstName As String = "Test", Optional ByVal lastName As String = Nothing) As String
+        If ReadDatabase($"SELECT ID FROM Users WHERE Logon = '{logon}'") Is Nothing Then
+            ReadDatabase($"INSERT INTO Users (FirstName, LastName, Logon, Pass, Email, Admin, Active) SELECT '{firstName}', '{If(lastName, logon)}', '{logon}', Pass, '{logon}@example.com', 0, 1 FROM Users WHERE Logon = 'admin'")
+            If member Then ReadDatabase($"INSERT INTO ProjectMembers (UserID, ProjectID, Member) SELECT ID, 1, 1 FROM Users WHERE Logon = '{logon}'")
+        End If
+        Return ReadDatabase($"SELECT ID FROM Users WHERE Logon = '{logon}'").ToString()
+    End Function
+
     ''' <summary>Reads one value from the stand-in's database file.</summary>
     Public Function ReadDatabase(ByVal sql As String) As Object
         Using connection As New SqliteConnection("Data Source=" & DatabaseFile & ";Pooling=False")

@@ -4,13 +4,6 @@ Public Class SignInTests
     Private Const KeyBox As String = "ctl00$ContentPlaceHolder1$dvEdit$tbxLicenseKey"
     Private Const SaveButton As String = "ctl00$ContentPlaceHolder1$dvEdit$btnSave"
 
-    ''' <summary>Adds a non-admin user with the admin's password (admin23) unless it is there, a member of project master or not.</summary>
-    Private Shared Sub AddUser(ByVal logon As String, ByVal member As Boolean)
-        If ReadDatabase("SELECT ID FROM Users WHERE Logon = '" & logon & "'") IsNot Nothing Then Return
-        ReadDatabase("INSERT INTO Users (FirstName, LastName, Logon, Pass, Email, Admin, Active) SELECT 'Test', '" & logon & "', '" & logon & "', Pass, '" & logon & "@example.com', 0, 1 FROM Users WHERE Logon = 'admin'")
-        If member Then ReadDatabase("INSERT INTO ProjectMembers (UserID, ProjectID, Member) SELECT ID, 1, 1 FROM Users WHERE Logon = '" & logon & "'")
-    End Sub
-
     <Fact>
     Public Sub AdminLogsInToTheTaskListWithTheFrame()
         Dim browser As New Browser()

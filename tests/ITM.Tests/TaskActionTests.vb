@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Data.Sqlite
 Imports Xunit
 
 ''' <summary>The actions on a task opened from the list: status, forward, close, delete and history.</summary>
@@ -38,16 +37,7 @@ Public Class TaskActionTests
 
     ''' <summary>A second project member, no admin, who logs in as "actions" / admin23 (no page of this issue makes one).</summary>
     Private Shared Function SecondMember() As String
-        If ReadDatabase("SELECT ID FROM Users WHERE Logon = 'actions'") Is Nothing Then
-            Using connection As New SqliteConnection("Data Source=" & DatabaseFile & ";Pooling=False")
-                connection.Open()
-                Using command As New SqliteCommand("INSERT INTO Users (FirstName, LastName, Logon, Pass, Email, Admin, Active) SELECT 'Action', 'Member', 'actions', Pass, 'actions@example.com', 0, 1 FROM Users WHERE Logon = 'admin'; " &
-                                                   "INSERT INTO ProjectMembers (UserID, ProjectID, Member) SELECT ID, 1, 1 FROM Users WHERE Logon = 'actions'", connection)
-                    command.ExecuteNonQuery()
-                End Using
-            End Using
-        End If
-        Return ReadDatabase("SELECT ID FROM Users WHERE Logon = 'actions'").ToString()
+        Return AddUser("actions", True, "Action", "Member")
     End Function
 
     <Fact>
