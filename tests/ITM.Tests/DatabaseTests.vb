@@ -30,6 +30,7 @@ Public Class DatabaseTests
         browser.Url = "/AdminDatabase.aspx?Restore=" & Uri.EscapeDataString(file)
         Assert.Contains("Restore Successfully Finished.", browser.Post(New Dictionary(Of String, String)))
         Assert.Equal(before, Message(browser))
+        browser.Get("AdminDatabase.aspx")
         browser.Url = "/AdminDatabase.aspx?Delete=" & Uri.EscapeDataString(file)
         browser.Post(New Dictionary(Of String, String))
     End Sub
