@@ -3,21 +3,14 @@ Imports Xunit
 Public Class ReportsTests
     Private Const P As String = "ctl00$ContentPlaceHolder1$"
 
-    Private Shared Sub NewTask(ByVal browser As Browser, ByVal title As String, ByVal typeID As String, ByVal priorityID As String)
-        browser.Get("NewTask.aspx")
-        browser.Post(New Dictionary(Of String, String) From {
-            {P & "dvEdit$tbTitle", title}, {P & "dvEdit$cbType", typeID}, {P & "dvEdit$cbPriority", priorityID},
-            {P & "dvEdit$tbDescription", "About " & title}, {P & "dvEdit$cbAssignedTo", "1"}, {P & "dvEdit$btnInsert", "Insert"}})
-    End Sub
-
     <Fact>
     Public Sub AFilteredReportShowsTheMatchingTasksOnly()
         Dim browser As New Browser()
         browser.LogIn()
         Dim token As String = Guid.NewGuid().ToString("N").Substring(0, 8)
-        NewTask(browser, "Crash " & token, "1", "2")
-        NewTask(browser, "Slow " & token, "1", "1")
-        NewTask(browser, "Idea " & token, "2", "2")
+        NewTask(browser, "Crash " & token, description:="About Crash " & token, typeID:="1", priorityID:="2")
+        NewTask(browser, "Slow " & token, description:="About Slow " & token, typeID:="1", priorityID:="1")
+        NewTask(browser, "Idea " & token, description:="About Idea " & token, typeID:="2", priorityID:="2")
         browser.Get("Reports.aspx")
         Dim filters As New Dictionary(Of String, String) From {
             {P & "cbDetails", "System.String:short"}, {P & "cbUsers", "1"}, {P & "tbxTitle", token}, {P & "cbxType", "1"},

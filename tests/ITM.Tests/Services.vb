@@ -105,6 +105,17 @@ Public Module Services
         Return ReadDatabase($"SELECT ID FROM Users WHERE Logon = '{logon}'").ToString()
     End Function
 
+    ''' <summary>Fills in and submits NewTask.aspx as the logged-in user; returns the page it ends on.</summary>
+    Public Function NewTask(ByVal browser As Browser, ByVal title As String, Optional ByVal assignee As String = "1", Optional ByVal description As String = "Described",
+                            Optional ByVal typeID As String = "2", Optional ByVal priorityID As String = "2") As String
+        Const F As String = "ctl00$ContentPlaceHolder1$dvEdit$"
+        browser.Get("NewTask.aspx")
+        Return browser.Post(New Dictionary(Of String, String) From {
+            {F & "tbTitle", title}, {F & "cbType", typeID}, {F & "cbPriority", priorityID}, {F & "tbDescription", description}, {F & "cbAssignedTo", assignee},
+            {F & "deStartDate", "20/01/2027"}, {F & "deEndDate", "28/02/2027"}, {F & "deRemainderDate", "25/01/2027"},
+            {F & "cbHours", "14"}, {F & "cbMinutes", "30"}, {F & "btnInsert", "Insert"}})
+    End Function
+
     ''' <summary>Reads one value from the stand-in's database file.</summary>
     Public Function ReadDatabase(ByVal sql As String) As Object
         Using connection As New SqliteConnection("Data Source=" & DatabaseFile & ";Pooling=False")

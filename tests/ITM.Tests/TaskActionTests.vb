@@ -17,11 +17,7 @@ Public Class TaskActionTests
     ''' <summary>Creates a task through NewTask.aspx and opens it in TaskDescription.aspx; returns its title.</summary>
     Private Shared Function OpenNewTask(ByVal browser As Browser) As String
         Dim title As String = "Action " & Guid.NewGuid().ToString("N").Substring(0, 10)
-        browser.Get("NewTask.aspx")
-        browser.Post(New Dictionary(Of String, String) From {
-            {F & "tbTitle", title}, {F & "cbType", "1"}, {F & "cbPriority", "1"}, {F & "tbDescription", "line one" & vbCrLf & "line two"},
-            {F & "cbAssignedTo", "1"}, {F & "deStartDate", "20/01/2027"}, {F & "deEndDate", "28/02/2027"}, {F & "deRemainderDate", "25/01/2027"},
-            {F & "cbHours", "14"}, {F & "cbMinutes", "30"}, {F & "btnInsert", "Insert"}})
+        NewTask(browser, title, description:="line one" & vbCrLf & "line two", typeID:="1", priorityID:="1")
         browser.Get("TaskDescription.aspx?ID=" & ReadDatabase($"SELECT MIN(ID) FROM Tasks WHERE Title = '{title}'").ToString())
         Return title
     End Function

@@ -18,15 +18,6 @@ Public Class TaskTests
         Return prefix & Guid.NewGuid().ToString("N").Substring(0, 10)
     End Function
 
-    ''' <summary>Fills in and submits NewTask.aspx as the logged-in user.</summary>
-    Private Shared Function NewTask(ByVal browser As Browser, ByVal title As String, Optional ByVal assignee As String = "1", Optional ByVal description As String = "Described") As String
-        browser.Get("NewTask.aspx")
-        Return browser.Post(New Dictionary(Of String, String) From {
-            {F & "tbTitle", title}, {F & "cbType", "2"}, {F & "cbPriority", "2"}, {F & "tbDescription", description}, {F & "cbAssignedTo", assignee},
-            {F & "deStartDate", "20/01/2027"}, {F & "deEndDate", "28/02/2027"}, {F & "deRemainderDate", "25/01/2027"},
-            {F & "cbHours", "14"}, {F & "cbMinutes", "30"}, {F & "btnInsert", "Insert"}})
-    End Function
-
     ''' <summary>Opens a page whose form posts back to its address with the query (Browser.Post keeps only the path).</summary>
     Private Shared Function Open(ByVal browser As Browser, ByVal page As String) As String
         browser.Get(page)
