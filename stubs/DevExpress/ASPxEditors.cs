@@ -1,7 +1,8 @@
 // Stand-in for the DevExpress 7.3 web controls (DevExpress.Web.ASPxEditors), written from the callers
 // in the web parts. The editors render plain HTML (span, a, input, textarea, select), keep their values
 // in view state, read them back from the posted form, raise the events the pages handle, and validate
-// RequiredField and RegularExpression on the server as page validators.
+// RequiredField and RegularExpression on the server as page validators; the browser checks
+// RequiredField before a button that causes validation posts.
 using System;
 using System.Collections;
 using System.Collections.Specialized;
@@ -34,6 +35,8 @@ namespace DevExpress.Web.ASPxEditors
 
     public class ASPxLabel : ASPxEditBase
     {
+        // The client object's text is HTML, as the pages' scripts pass it encoded.
+        protected override string ClientKind { get { return "label"; } }
         public string Text { get { return ViewStateText("Text"); } set { ViewState["Text"] = value; } }
 
         protected override void RenderContents(HtmlTextWriter writer) { writer.Write(Encode(Text)); }
@@ -79,6 +82,7 @@ namespace DevExpress.Web.ASPxEditors
         public bool AutoPostBack { get; set; }
         public DefaultBoolean Wrap { get; set; }
         public ButtonClientSideEvents ClientSideEvents { get { return clientSideEvents; } }
+        protected override string ClientEvents { get { return ClientEvent("click", ClientSideEvents.Click); } }
 
         public event EventHandler Click { add { Events.AddHandler(EventClick, value); } remove { Events.RemoveHandler(EventClick, value); } }
         event CommandEventHandler IButtonControl.Command { add { } remove { } }
@@ -89,6 +93,7 @@ namespace DevExpress.Web.ASPxEditors
             writer.AddAttribute(HtmlTextWriterAttribute.Name, UniqueID);
             writer.AddAttribute(HtmlTextWriterAttribute.Value, Text);
             if (AutoPostBack && PostBackUrl.Length > 0) writer.AddAttribute("formaction", ResolveClientUrl(PostBackUrl));
+            if (!CausesValidation) writer.AddAttribute("formnovalidate", "formnovalidate");
             base.AddAttributesToRender(writer);
         }
 
@@ -206,6 +211,12 @@ namespace DevExpress.Web.ASPxEditors
             if (Page != null) Page.RegisterRequiresPostBack(this);
         }
 
+        protected override void AddAttributesToRender(HtmlTextWriter writer)
+        {
+            if (ValidationSettings.RequiredField.IsRequired) writer.AddAttribute("required", "required");
+            base.AddAttributesToRender(writer);
+        }
+
         public override void RenderControl(HtmlTextWriter writer)
         {
             base.RenderControl(writer);
@@ -253,6 +264,8 @@ namespace DevExpress.Web.ASPxEditors
         readonly TextEditClientSideEvents clientSideEvents = new TextEditClientSideEvents();
         protected ASPxTextEdit(HtmlTextWriterTag tag) : base(tag) { }
         public TextEditClientSideEvents ClientSideEvents { get { return clientSideEvents; } }
+        protected override string ClientKind { get { return "edit"; } }
+        protected override string ClientEvents { get { return ClientEvent("keypress", ClientSideEvents.KeyPress); } }
         public int MaxLength { get; set; }
 
         public string Text
@@ -303,6 +316,14 @@ namespace DevExpress.Web.ASPxEditors
             if (MaxLength > 0) writer.AddAttribute(HtmlTextWriterAttribute.Maxlength, MaxLength.ToString(CultureInfo.InvariantCulture));
             if (ReadOnly) writer.AddAttribute(HtmlTextWriterAttribute.ReadOnly, "readonly");
             base.AddAttributesToRender(writer);
+        }
+
+        // A browser drops CR and LF from a password box's value and reads NUL as U+FFFD: the rendered
+        // value posted back so changed is the value unchanged.
+        protected override bool LoadPostValue(string posted)
+        {
+            if (Password && posted == Text.Replace("\r", "").Replace("\n", "").Replace('\0', '\uFFFD')) return false;
+            return base.LoadPostValue(posted);
         }
     }
 
@@ -389,6 +410,7 @@ namespace DevExpress.Web.ASPxEditors
         public string EditFormatString { get; set; }
         public EditButtonStyle ButtonStyle { get { return buttonStyle; } }
         public DateEditCalendarProperties CalendarProperties { get { return calendarProperties; } }
+        protected override string ClientKind { get { return "edit"; } }
 
         public DateTime Date
         {
@@ -467,7 +489,8 @@ namespace DevExpress.Web.ASPxEditors
                 writer.AddAttribute("min", MinValue.ToString(CultureInfo.InvariantCulture));
                 writer.AddAttribute("max", MaxValue.ToString(CultureInfo.InvariantCulture));
             }
-            writer.AddAttribute("step", Increment > 0 ? Increment.ToString(CultureInfo.InvariantCulture) : "any");
+            // Increment is the spin buttons' step only: any value in range is valid.
+            writer.AddAttribute("step", "any");
             base.AddAttributesToRender(writer);
         }
 
@@ -558,6 +581,8 @@ namespace DevExpress.Web.ASPxEditors
         public EditButtonStyle ButtonStyle { get { return buttonStyle; } }
         public ImageProperties LoadingPanelImage { get; } = new ImageProperties();
         public ComboBoxClientSideEvents ClientSideEvents { get { return clientSideEvents; } }
+        protected override string ClientKind { get { return "combo"; } }
+        protected override string ClientEvents { get { return ClientEvent("change", ClientSideEvents.SelectedIndexChanged); } }
         public event EventHandler SelectedIndexChanged { add { Events.AddHandler(EventSelectedIndexChanged, value); } remove { Events.RemoveHandler(EventSelectedIndexChanged, value); } }
         public event EventHandler DataBound { add { Events.AddHandler(EventDataBound, value); } remove { Events.RemoveHandler(EventDataBound, value); } }
 

@@ -1,6 +1,6 @@
 // Stand-in for the DevExpress 7.3 web controls (DevExpress.Web.ASPxPopupControl), written from the
 // callers in the web parts: a div with the header text and the child controls, hidden unless
-// ShowOnPageLoad is set.
+// ShowOnPageLoad is set or its client object shows it at an element.
 using System.Web;
 using System.Web.UI;
 using DevExpress.Web.ASPxClasses;
@@ -35,6 +35,7 @@ namespace DevExpress.Web.ASPxPopupControl
         public PopupWindowStyle HeaderStyle { get { return headerStyle; } }
         public ImageProperties SizeGripImage { get { return sizeGripImage; } }
         public CloseButtonImageProperties CloseButtonImage { get { return closeButtonImage; } }
+        protected override string ClientKind { get { return "popup"; } }
 
         protected override void AddAttributesToRender(HtmlTextWriter writer)
         {

@@ -52,13 +52,13 @@ Public Class AdminTests
         admin.Post(Fields("lbxAvailable", userID, "btnAdd", "->"))
     End Sub
 
-    ''' <summary>Adds an active user (password "pw") in AdminUsers and makes them a member of master.</summary>
-    Private Shared Function AddUser(admin As Browser, logon As String) As String
+    ''' <summary>Adds an active user (password "pw" unless given) in AdminUsers and makes them a member of master.</summary>
+    Private Shared Function AddUser(admin As Browser, logon As String, Optional password As String = "pw") As String
         admin.Get("AdminUsers.aspx")
         Fire(admin, "grUsers", "ADDNEW")
         Const ef As String = "grUsers$ef$"
         Fire(admin, "grUsers", "UPDATE", ef & "tbFirstName", "First", ef & "tbLastName", logon, ef & "tbLogon", logon,
-             ef & "tbPass", "pw", ef & "tbEmail", logon & "@example.com", ef & "cbAdmin", "False", ef & "cbActive", "True")
+             ef & "tbPass", password, ef & "tbEmail", logon & "@example.com", ef & "cbAdmin", "False", ef & "cbActive", "True")
         Dim id As String = Db($"SELECT ID FROM Users WHERE Logon = '{logon}'")
         AddMember(admin, "1", id)
         Return id
@@ -131,6 +131,22 @@ Public Class AdminTests
         Assert.Contains("You can not add two users with same user names!", admin.Html)
         Dim user As New Browser()
         Assert.Contains("Current User: Edited " & logon, user.LogIn(logon, "pw"))
+    End Sub
+
+    <Fact>
+    Public Sub AdminUsersKeepsAPasswordThatTheBrowserPostsBackWithoutItsLineBreak()
+        Dim admin As Browser = AdminTests.Admin()
+        Dim logon As String = "crlf" & Tag
+        ' The stored hash of "pw6" holds a CR, which a browser's password box drops from its value.
+        AddUser(admin, logon, "pw6")
+        Dim stored As String = Db($"SELECT Pass FROM Users WHERE Logon = '{logon}'")
+        Assert.Contains(vbCr, stored)
+        admin.Get("AdminUsers.aspx")
+        Fire(admin, "grUsers", "STARTEDIT|" & RowOf(admin, "grUsers", logon))
+        Dim shown As String = Net.WebUtility.HtmlDecode(Regex.Match(admin.Html, "tbPass"" value=""([^""]*)""").Groups(1).Value)
+        Fire(admin, "grUsers", "UPDATE", "grUsers$ef$tbPass", shown.Replace(vbCr, "").Replace(vbLf, ""), "grUsers$ef$tbTel", "555")
+        Assert.Equal("555", Db($"SELECT Tel FROM Users WHERE Logon = '{logon}'"))
+        Assert.Equal(stored, Db($"SELECT Pass FROM Users WHERE Logon = '{logon}'"))
     End Sub
 
     <Fact>

@@ -266,6 +266,8 @@ Namespace ASP
             parameterContainer.Controls(5).RenderControl(__w)
             __w.Write("</td></tr></table></td></tr></table>" & vbCrLf)
             parameterContainer.Controls(6).RenderControl(__w)
+            ' OnMoreInfoClick is the target of the Event links built in __BuildControlEventTemplate.
+            __w.Write(vbCrLf & "<script type=""text/javascript"">" & vbCrLf & "function OnMoreInfoClick(element, comment) {" & vbCrLf & "    edAddress.SetText(comment);" & vbCrLf & "    popup.ShowAtElement(element);" & vbCrLf & "}" & vbCrLf & "</script>" & vbCrLf)
         End Sub
 
         Private Sub __BuildControlTree(ByVal __ctrl As taskhistory_aspx)
