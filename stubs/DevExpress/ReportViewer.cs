@@ -2,8 +2,8 @@
 // the callers in part 011 (Reports.aspx). The viewer shows the report's bands as a plain HTML table,
 // RowsPerPage data rows a page, and keeps the shown page in a hidden field. The toolbar pages through
 // it, prints the report or the shown page (the browser's print, in a new window) and saves the report
-// as text or CSV; it enables its paging buttons from the shown page. Styling, image and the items'
-// starting Enabled settings are accepted and ignored.
+// in each format it lists (ReportExport); it enables its paging buttons from the shown page. Styling,
+// image and the items' starting Enabled settings are accepted and ignored.
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
@@ -11,6 +11,7 @@ using System.Drawing;
 using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Text;
 using System.Web;
 using System.Web.UI;
 using System.Web.UI.WebControls;
@@ -91,8 +92,12 @@ namespace DevExpress.XtraReports.Web
             if (Report != null) WriteTable(writer, Lines(PageIndex * RowsPerPage, (PageIndex + 1) * RowsPerPage));
         }
 
+        static readonly Dictionary<string, string> ContentTypes = new Dictionary<string, string> {
+            { "pdf", "application/pdf" }, { "xls", "application/vnd.ms-excel" }, { "rtf", "application/rtf" }, { "mht", "message/rfc822" },
+            { "txt", "text/plain" }, { "png", "image/png" }, { "csv", "text/csv" } };
+
         // Answers the request with the report instead of the page: "print" (all) or "printpage" as a
-        // page that opens the print dialog; "disk" or "window" saves it in format txt or csv.
+        // page that opens the print dialog; "disk" or "window" saves it in one of the ContentTypes formats.
         internal void Send(string command, string format)
         {
             HttpResponse response = Page.Response;
@@ -104,17 +109,32 @@ namespace DevExpress.XtraReports.Web
                 WriteTable(response.Output, lines);
                 response.Write("</body></html>");
             }
-            else if (format == "txt" || format == "csv")
+            else if (format != null && ContentTypes.ContainsKey(format))
             {
-                response.ContentType = format == "csv" ? "text/csv" : "text/plain";
+                response.ContentType = ContentTypes[format];
                 response.AddHeader("Content-Disposition", (command == "disk" ? "attachment" : "inline") + "; filename=" + ID + "." + format);
-                foreach (string[] line in lines)
-                    response.Write(format == "txt" ? string.Join("\t", line) + "\r\n" : "\"" + string.Join("\",\"", line.Select(c => c.Replace("\"", "\"\""))) + "\"\r\n");
+                // PDFsharp seeks in its stream, which the response's does not allow.
+                var file = new MemoryStream();
+                if (format == "pdf") ReportExport.Pdf(lines, file);
+                else if (format == "xls") ReportExport.Xls(lines, file);
+                else if (format == "rtf") ReportExport.Rtf(lines, file);
+                else if (format == "png") ReportExport.Png(lines, file);
+                else if (format == "mht")
+                {
+                    var table = new StringWriter();
+                    WriteTable(table, lines);
+                    ReportExport.Mht(table.ToString(), file);
+                }
+                else
+                    using (var text = new StreamWriter(file, new UTF8Encoding(false), 1024, true))
+                        foreach (string[] line in lines)
+                            text.Write(format == "txt" ? string.Join("\t", line) + "\r\n" : "\"" + string.Join("\",\"", line.Select(c => c.Replace("\"", "\"\""))) + "\"\r\n");
+                response.BinaryWrite(file.ToArray());
             }
             else
             {
                 response.StatusCode = 501;
-                response.Write("Export to " + HttpUtility.HtmlEncode(format) + " is not available here: choose Text or Csv.");
+                response.Write("Export to " + HttpUtility.HtmlEncode(format) + " is not available.");
             }
             response.End();
         }

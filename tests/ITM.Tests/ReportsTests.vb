@@ -1,3 +1,4 @@
+Imports System.Text
 Imports Xunit
 
 Public Class ReportsTests
@@ -22,5 +23,27 @@ Public Class ReportsTests
         Assert.DoesNotContain("About Crash", html)
         filters(P & "cbDetails") = "System.String:Long"
         Assert.Contains("<td>About Crash " & token & "</td>", browser.Post(filters))
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesTheReportInEachFormatTheToolbarLists()
+        Dim browser As New Browser()
+        browser.LogIn()
+        Dim token As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+        NewTask(browser, "Export " & token)
+        browser.Get("Reports.aspx")
+        Dim report As String = browser.Post(New Dictionary(Of String, String) From {
+            {P & "cbDetails", "System.String:short"}, {P & "cbUsers", "1"}, {P & "tbxTitle", token}, {P & "btnGenerate", "Generate"}})
+        ' Each format's file signature; the title is not readable in the image.
+        Dim signatures As New Dictionary(Of String, Byte()) From {
+            {"pdf", Encoding.ASCII.GetBytes("%PDF-")}, {"xls", {&HD0, &HCF, &H11, &HE0, &HA1, &HB1, &H1A, &HE1}}, {"rtf", Encoding.ASCII.GetBytes("{\rtf1")},
+            {"mht", Encoding.ASCII.GetBytes("MIME-Version: 1.0")}, {"txt", {}}, {"png", {&H89, &H50, &H4E, &H47, &HD, &HA, &H1A, &HA}}, {"csv", {}}}
+        For Each saved In signatures
+            Assert.Contains($"<option value=""{saved.Key}"">", report)
+            browser.Html = report
+            browser.Post(New Dictionary(Of String, String) From {{P & "ReportToolbar1", "disk"}, {P & "ReportToolbar1_format", saved.Key}})
+            Assert.Equal(saved.Value, browser.Body.Take(saved.Value.Length))
+            If saved.Key <> "png" Then Assert.Contains(token, Encoding.Latin1.GetString(browser.Body))
+        Next
     End Sub
 End Class

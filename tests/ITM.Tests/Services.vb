@@ -173,6 +173,8 @@ Public Class Browser
         .BaseAddress = New Uri($"http://127.0.0.1:{Site.Port}/"), .Timeout = TimeSpan.FromMinutes(2)}
     Public Property Url As String
     Public Property Html As String
+    ''' <summary>The last response's body as sent (a saved file).</summary>
+    Public Property Body As Byte()
 
     Public Sub New()
         StartSite()
@@ -180,7 +182,8 @@ Public Class Browser
 
     Private Function Load(ByVal response As Net.Http.HttpResponseMessage) As String
         Url = response.RequestMessage.RequestUri.PathAndQuery
-        Html = response.Content.ReadAsStringAsync().Result
+        Body = response.Content.ReadAsByteArrayAsync().Result
+        Html = Text.Encoding.UTF8.GetString(Body)
         Return Html
     End Function
 
