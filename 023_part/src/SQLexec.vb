@@ -41,12 +41,15 @@ Public Class SQLexec
 	End Function
 
 	''' <summary>
-	''' Возвращает строку
+	''' Возвращает строку; values go in as the parameters @p0, @p1, ...
 	''' </summary>
-	Public Shared Function Read(ByVal strSQL As String) As String
+	Public Shared Function Read(ByVal strSQL As String, ByVal ParamArray values() As Object) As String
 		Dim connectionString As String = WebConfigurationManager.ConnectionStrings("IssueTrackingConnectionString").ToString()
 		Using connection As New SqlConnection(connectionString)
 			Dim command As New SqlCommand(strSQL, connection)
+			For i As Integer = 0 To values.Length - 1
+				command.Parameters.AddWithValue("@p" & i, values(i))
+			Next
 			Try
 				connection.Open()
 				Dim reader As SqlDataReader = command.ExecuteReader()
@@ -149,7 +152,7 @@ Public Class SQLexec
 	''' Возвращает имя пользователя
 	''' </summary>
 	Public Shared Function GetName(ByVal strString As String) As String
-		Dim pattern As Regex = New Regex("\[.*:\d*\]")
+		Dim pattern As Regex = New Regex("\[\w+:\d*\]") 'one [Table:ID] placeholder; a table name of word characters only
 		Dim matchCollection As MatchCollection = pattern.Matches(strString)
 		Dim strID As String
 
@@ -172,7 +175,7 @@ Public Class SQLexec
 	''' Возвращает ФИО пользователя
 	''' </summary>
 	Public Shared Function GetFullName(ByVal strString As String) As String
-		Return Read("SELECT FirstName + ' ' + LastName  FROM Users WHERE ID = " & strString)
+		Return Read("SELECT FirstName + ' ' + LastName  FROM Users WHERE ID = @p0", strString)
 	End Function
 
 	''' <summary>
@@ -252,6 +255,13 @@ Public Class SQLexec
 		Dim tmp As String = "WHERE ID=@CurrentTaskID"
 		If strCurrentTaskID = 0 Then tmp = ""
 		Dim startDateValue As String = Nothing
+		' A value that is not its column's own name goes in as a parameter; the name copies the column.
+		Dim values As New Dictionary(Of String, String)
+		Dim Column = Function(value As String, name As String) As String
+						 If value = name Then Return name
+						 values("@" & name) = value
+						 Return "@" & name
+					 End Function
 		Dim endDateValue As String = Nothing
 		If strStartDate = "" Then
 			strStartDate = "NULL"
@@ -291,9 +301,9 @@ Public Class SQLexec
 		 " ,SendEmail" & _
 		 ",IsForward" & _
 		 ",ProjectID" & _
-		 ")  SELECT (" & strTaskID & ") ,(" & strVerID & " + 1) ,(@Title) ,(" & strTypeID & ") ,(" & strPriorityID & ") ,(" & strStatusID & ") ,(" & strReasonID & ") ,(" & _
-		 strAssignedToID & ") ,(" & strCreatedByID & ") ,(Date) as Date ,(@Description) ,(" & strStartDate & ") ,(" & strEndDate & ") ,(" & intDeleted & _
-		 ") ,(" & intClosed & ")  ,(" & strRemainderDate & ") ,(" & strSendEmail & ") ,(" & IsForwarded & ") ,(ProjectID) FROM Tasks " & tmp
+		 ")  SELECT (" & Column(strTaskID, "TaskID") & ") ,(" & Column(strVerID, "VerID") & " + 1) ,(@Title) ,(" & Column(strTypeID, "TypeID") & ") ,(" & Column(strPriorityID, "PriorityID") & ") ,(" & Column(strStatusID, "StatusID") & ") ,(" & Column(strReasonID, "ReasonID") & ") ,(" & _
+		 Column(strAssignedToID, "AssignedToID") & ") ,(" & Column(strCreatedByID, "CreatedByID") & ") ,(Date) as Date ,(@Description) ,(" & strStartDate & ") ,(" & strEndDate & ") ,(" & intDeleted & _
+		 ") ,(" & intClosed & ")  ,(" & Column(strRemainderDate, "RemainderDate") & ") ,(" & Column(strSendEmail, "SendEmail") & ") ,(" & Column(IsForwarded, "IsForward") & ") ,(ProjectID) FROM Tasks " & tmp
 		Dim connectionString As String = WebConfigurationManager.ConnectionStrings("IssueTrackingConnectionString").ToString()
 		Dim cnStandard As New SqlConnection(connectionString)
 		Try
@@ -303,6 +313,9 @@ Public Class SQLexec
 			If tmp <> "" Then Command.Parameters.AddWithValue("@CurrentTaskID", strCurrentTaskID)
 			If startDateValue IsNot Nothing Then Command.Parameters.AddWithValue("@StartDate", startDateValue)
 			If endDateValue IsNot Nothing Then Command.Parameters.AddWithValue("@EndDate", endDateValue)
+			For Each pair As KeyValuePair(Of String, String) In values
+				Command.Parameters.AddWithValue(pair.Key, pair.Value)
+			Next
 			cnStandard.Open()
 			Command.ExecuteNonQuery()
 		Finally
