@@ -25,19 +25,21 @@ Partial Public Class TaskDescription
         Session("currentTaskID") = Request.QueryString("ID")
         Dim taskKey As Integer = 0
         Integer.TryParse(CStr(Request.QueryString("ID")), taskKey)
-        Session("TaskID") = SQLexec.Read("SELECT TaskID FROM Tasks WHERE ID = " & taskKey)
+        'The task, its attachments and uploads take one filter: a task that is not the user's is not opened
+        Dim AdmF As String = "  WHERE ID='" & taskKey & "'" & isAdminUser() & " AND Tasks.ProjectID = " & Session("ProjectID")
+        Session("TaskID") = SQLexec.Read("SELECT TaskID FROM Tasks" & AdmF)
+        If Session("TaskID") = "" Then Response.Redirect("Default.aspx")
 
-        'If page loaded first time - set default filter
+        'If page loaded first time - reset the marker
         If Not IsPostBack Then
 
             'reset "Just Submitted" marker
             Session.Remove("JustSubmitted")
 
-            'Add filter
-            Dim AdmF As String = "  WHERE ID='" & taskKey & "'" & isAdminUser() & " AND Tasks.ProjectID = " & Session("ProjectID")
-            dsTasks.SelectCommand += AdmF
-
         End If
+
+        'Add filter, on postbacks too, since a postback may bind the details view again
+        dsTasks.SelectCommand += AdmF
 
 
         'Add filter to downloads
@@ -168,6 +170,8 @@ Partial Public Class TaskDescription
 
         End If
 
+        'nothing changed: the next Save may update again
+        Session.Remove("JustSubmitted")
         e.Cancel = True
 
     End Sub

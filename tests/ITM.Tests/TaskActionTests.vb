@@ -112,9 +112,11 @@ Public Class TaskActionTests
         Dim admin As New Browser()
         admin.LogIn()
         Dim title As String = OpenNewTask(admin)
+        Dim attachment As String = title & ".txt"
+        admin.PostFile(P & "FileUpload", attachment, Text.Encoding.UTF8.GetBytes("x"), New Dictionary(Of String, String) From {{P & "btnFileUpload", "Upload"}})
         Dim user As New Browser()
         user.LogIn("actions", "admin23")
-        user.Get("TaskDescription.aspx?ID=" & ReadDatabase($"SELECT ID FROM Tasks WHERE Title = '{title}'").ToString())
+        Assert.DoesNotContain(attachment, user.Get("TaskDescription.aspx?ID=" & ReadDatabase($"SELECT ID FROM Tasks WHERE Title = '{title}'").ToString()))
         For Each page As String() In {New String() {"TaskStatus", "btnSave"}, New String() {"TaskForward", "btnSend"}, New String() {"TaskClose", "btnClose"}, New String() {"TaskDelete", "btnDelete"}}
             Dim html As String = user.Get(page(0) & ".aspx")
             Assert.DoesNotContain(title, html)
@@ -122,6 +124,6 @@ Public Class TaskActionTests
             user.Post(New Dictionary(Of String, String) From {{F & page(1), "x"}, {F & "tbNotes", "x"}, {F & "cbForwardTo", member}, {F & "cbReasonID", "1"}})
         Next
         Assert.Equal("1,1,0,0", Latest(title, "VerID || ',' || AssignedToID || ',' || Closed || ',' || IsForward"))
-        Assert.Equal(1L, ReadDatabase($"SELECT COUNT(*) FROM HistoryLog WHERE TaskID = {TaskID(title)}"))
+        Assert.Equal(2L, ReadDatabase($"SELECT COUNT(*) FROM HistoryLog WHERE TaskID = {TaskID(title)}")) ' created, and the admin's upload
     End Sub
 End Class

@@ -129,8 +129,12 @@ Public Class TaskTests
         For Each page As String In {"TaskStatus", "TaskForward", "TaskClose", "TaskDelete", "TaskHistory"}
             Assert.Contains($"<a href=""{page}.aspx"">", html)
         Next
-        html = browser.Post(New Dictionary(Of String, String) From {
-            {F & "tbTitle", title & " edited"}, {F & "cbType", "1"}, {F & "cbPriority", "2"}, {F & "tbDescription", "Described"}, {F & "btnSave", "Save"}})
+        Dim form As New Dictionary(Of String, String) From {
+            {F & "tbTitle", title}, {F & "cbType", "2"}, {F & "cbPriority", "2"}, {F & "tbDescription", "Described"}, {F & "btnSave", "Save"}}
+        Assert.Contains(title, browser.Post(form)) ' nothing changed: no new version, the page stays
+        form(F & "tbTitle") = title & " edited"
+        form(F & "cbType") = "1"
+        html = browser.Post(form)
         Assert.Equal("/Default.aspx", browser.Url)
         Assert.Contains(title & " edited", html)
         Assert.Equal("2,1", ReadDatabase($"SELECT VerID || ',' || TypeID FROM Tasks WHERE ID = {IdOf(title & " edited")}").ToString())
@@ -155,6 +159,10 @@ Public Class TaskTests
         Assert.DoesNotContain(name, html)
         Assert.False(File.Exists(saved))
         Assert.Equal(0L, ReadDatabase($"SELECT COUNT(*) FROM Downloads WHERE FileName LIKE '%{name}'"))
+        ' An attached page is served as the file it is, not run.
+        Dim page As String = Unique("page") & ".aspx", source As String = "<%@ Page Language=""C#"" %><%= 6 * 7 %>"
+        browser.PostFile(P & "FileUpload", page, Text.Encoding.UTF8.GetBytes(source), New Dictionary(Of String, String) From {{P & "btnFileUpload", "Upload"}})
+        Assert.Equal(source, browser.Get($"Downloads/{Path.GetFileName(Path.GetDirectoryName(saved))}/{page}"))
     End Sub
 
     <Fact>
