@@ -21,10 +21,11 @@ Public Class AdminDatabase
         lblAcnowledge.ForeColor = Color.Black 'Once this page is reload acknowledge text color is set to black.
         isAdminUser()
         Master.FindControl("tblLeftMenuOptions").Visible = True
-        If Request.QueryString("Restore") IsNot Nothing Then
+        ' Restore and Delete come from the grid's buttons, which post this page's form back; a plain link does neither.
+        If IsPostBack AndAlso Request.QueryString("Restore") IsNot Nothing Then
             btnRestore_Click(Request.QueryString("Restore"))
         End If
-        If Request.QueryString("Delete") IsNot Nothing Then
+        If IsPostBack AndAlso Request.QueryString("Delete") IsNot Nothing Then
             btnDelete_Click(Request.QueryString("Delete"))
         End If
         grBackUps.DataSource = SQLexec.GetDirectoryContent(Server.MapPath("Downloads/BackUp/"))
@@ -52,21 +53,21 @@ Public Class AdminDatabase
             Dim ds As SqlDataAdapter = New SqlDataAdapter("SELECT * FROM [" & TableName.Replace("]", "]]") & "]", SQLexec.GetConnectionString)
             ds.Fill(dbSet, TableName)
         Next
-        Dim FileName As String = "Database" + Now.ToString("dd.MM.yyyy(hhss)") + ".zip"
+        Dim FileName As String = "Database" + Now.ToString("dd.MM.yyyy(HHmmss)") + ".zip"
         dbSet.WriteXml(Server.MapPath("~/Downloads/BackUp/" & FileName), XmlWriteMode.WriteSchema)
 
         Dim SouceStream As New System.IO.FileStream(Server.MapPath("~/Downloads/BackUp/" & FileName), FileMode.Open)
         Dim buffer((SouceStream.Length + 1) - 1) As Byte
         SouceStream.Read(buffer, 0, buffer.Length)
         SouceStream.Close()
-        Dim stream As FileStream = File.Open(Server.MapPath("~/Downloads/BackUp/" & FileName), FileMode.OpenOrCreate)
+        Dim stream As FileStream = File.Open(Server.MapPath("~/Downloads/BackUp/" & FileName), FileMode.Create)
         Using stream
             Dim memStream As New MemoryStream
             'Compression 
             Using cmpStream As GZipStream = New GZipStream(memStream, CompressionMode.Compress)
                 cmpStream.Write(buffer, 0, buffer.Length)
             End Using
-            Dim buff As Byte() = memStream.GetBuffer
+            Dim buff As Byte() = memStream.ToArray
             Dim var As Byte
             var = buff(10)
             buff(10) = buff(13)
@@ -74,7 +75,8 @@ Public Class AdminDatabase
             stream.Write(buff, 0, buff.Length)
         End Using
         lblAcnowledge.Text = "Back Up Successfully Finished."
-        Response.Redirect("AdminDatabase.aspx")
+        grBackUps.DataSource = SQLexec.GetDirectoryContent(Server.MapPath("Downloads/BackUp/")) 'the list again, with the new file
+        grBackUps.DataBind()
     End Sub
 
     Public Function DecompressByte(ByVal byteCompressed() As Byte) As Byte()
@@ -84,7 +86,7 @@ Public Class AdminDatabase
             Dim asmStream As New MemoryStream(byteCompressed) 'contains zipped file
             Dim cmpStream As New GZipStream(asmStream, CompressionMode.Decompress)
             Dim byteLengthBytes(3) As Byte
-            asmStream.Position = asmStream.Length - 5
+            asmStream.Position = asmStream.Length - 4 'the footer's last 4 bytes hold the original size
             asmStream.Read(byteLengthBytes, 0, 4)
             intLength = BitConverter.ToInt32(byteLengthBytes, 0)
             asmStream.Position = 0
@@ -100,6 +102,8 @@ Public Class AdminDatabase
     End Function
 
     Protected Sub btnRestore_Click(ByVal fileRestore As String)
+        Dim conn As SqlConnection = New SqlConnection(SQLexec.GetConnectionString)
+        Dim lostRows As Integer = 0
         Try
             Dim NewDataSet As DataTable
             Dim adapter As SqlDataAdapter
@@ -107,7 +111,6 @@ Public Class AdminDatabase
             Dim newRow As DataRow
             Dim currentRow As DataRow
             Dim currentTable As DataTable
-            Dim conn As SqlConnection = New SqlConnection(SQLexec.GetConnectionString)
             Dim ds As New DataSet
             Dim newds As New DataSet
             Using stream As FileStream = File.Open(Server.MapPath("~/Downloads/BackUp/" & Path.GetFileName(fileRestore)), FileMode.Open)
@@ -146,7 +149,8 @@ Public Class AdminDatabase
                         Try
                             adapter.Update(newds, currentTable.TableName)
                         Catch ex As Exception
-
+                            newRow.RejectChanges() 'out of the table, so that the rows after it are still inserted
+                            lostRows += 1
                         End Try
                     Next
                 End If
@@ -168,14 +172,21 @@ Public Class AdminDatabase
                 Try
                     adapter.Update(newds, dt.TableName)
                 Catch ex As Exception
-
+                    newRow.RejectChanges()
+                    lostRows += 1
                 End Try
             Next
-            conn.Close()
-            lblAcnowledge.Text = "Restore Successfully Finished."
+            If lostRows = 0 Then
+                lblAcnowledge.Text = "Restore Successfully Finished."
+            Else
+                lblAcnowledge.Text = "Restore Finished, but " & lostRows & " rows could not be restored!"
+                lblAcnowledge.ForeColor = Color.Red
+            End If
         Catch ex As FileNotFoundException
             lblAcnowledge.Text = "Back Up does not exists!"
             lblAcnowledge.ForeColor = Color.Red
+        Finally
+            conn.Close()
         End Try
     End Sub
 
@@ -208,7 +219,8 @@ Public Class AdminDatabase
             End If
             FileUpload.SaveAs(Server.MapPath(PathFILEname))
             lblAcnowledge.Text = "Backup Uploaded Successfully."
-            Response.Redirect("AdminDatabase.aspx")
+            grBackUps.DataSource = SQLexec.GetDirectoryContent(Server.MapPath("Downloads/BackUp/"))
+            grBackUps.DataBind()
         Else
             lblAcnowledge.Text = "Please choose a file !"
         End If
