@@ -50,6 +50,14 @@ Partial Public Class ChangePass
     Protected Sub btnUpdate_Click(sender As Object, e As EventArgs) Handles btnUpdate.Click
         Dim connectionString As String = WebConfigurationManager.ConnectionStrings("IssueTrackingConnectionString").ToString()
 
+        ' A new password that is empty (the required fields) or retyped differently is not saved.
+        If Not Page.IsValid Then Return
+        If tbPass.Text <> tbPass2.Text Then
+            tbPass2.ErrorText = "The passwords do not match!"
+            tbPass2.IsValid = False
+            Return
+        End If
+
         ' Both sides are in encrypted form, so this only matches if CryptPassword gives the same
         ' output it gave when the stored value was saved.
         If (SQLexec.CryptPassword(tbOldPass.Text) = Session("OldPass")) Then

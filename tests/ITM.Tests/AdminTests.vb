@@ -91,6 +91,9 @@ Public Class AdminTests
         Dim form = Fields("tbOldPass", "wrong", "tbPass", "new", "tbPass2", "new", "btnUpdate", "Update")
         Assert.Contains("Please enter correct old password!", user.Post(form))
         form(P & "tbOldPass") = "pw"
+        form(P & "tbPass2") = "newer"
+        Assert.Contains("The passwords do not match!", user.Post(form))
+        form(P & "tbPass2") = "new"
         Assert.Contains("Data was updated.", user.Post(form))
         Dim again As New Browser()
         again.LogIn(logon, "new")
