@@ -34,11 +34,11 @@ Public Class NewTask
         e.Values("CreatedByID") = Session("currentUser")
         e.Values("Date") = Now()
 
-        ' The next TaskID is one above the current maximum. It is kept in Session so the creation
-        ' log below can refer to the new task.
+        ' The next TaskID is one above the current maximum. InsertNewTask takes it again in the
+        ' insert itself, so that two tasks sent at once get two numbers, and keeps that one in
+        ' Session so the creation log below can refer to the new task.
         Dim IssueID As String = SQLexec.Read("Select Max(TaskID) + 1 From Tasks")
         e.Values("TaskID") = IssueID
-        Session("TaskID") = e.Values("TaskID")
         ' InsertNewTask replaces StatusID and ReasonID with the first status and reason rows of
         ' the project, so these 1 values never reach the table.
         e.Values("StatusID") = 1   ' Start status
@@ -153,10 +153,11 @@ Public Class NewTask
 
         strInsert = "INSERT INTO Tasks (  TaskID,VerID,Title,TypeID,PriorityID,StatusID,ReasonID,AssignedToID,CreatedByID,Date,Description,StartDate,EndDate " & _
                                        ",Deleted ,Closed ,RemainderDate ,SendEmail,IsForward,ProjectID) " & _
-                                       " VALUES (@TaskID,@VerID,@Title,@TypeID,@PriorityID,@StatusID,"
+                                       " VALUES ((SELECT ISNULL(MAX(TaskID) + 1, 0) FROM Tasks WITH (UPDLOCK, HOLDLOCK)),@VerID,@Title,@TypeID,@PriorityID,@StatusID,"
         strInsert = strInsert & "@ReasonID,@AssignedToID,@CreatedByID,@Date,@Description,"
         strInsert = strInsert & "@StartDate,@EndDate,@Deleted,@Closed,"
         strInsert = strInsert & "@RemainderDate,@SendEmail,@IsForward,@ProjectID) "
+        strInsert = strInsert & "; SELECT TaskID FROM Tasks WHERE ID = SCOPE_IDENTITY()"
 
 
         Dim dbConnection As String = System.Web.Configuration.WebConfigurationManager.ConnectionStrings("IssueTrackingConnectionString").ToString()
@@ -172,8 +173,7 @@ Public Class NewTask
             sqlComInsert.Parameters.AddWithValue("@ReasonID", DbValue(strReasonID))
             sqlComInsert.Parameters.AddWithValue("@AssignedToID", DbValue(strAssignedToID))
             sqlComInsert.Parameters.AddWithValue("@CreatedByID", DbValue(strCreatedByID))
-            ' CStr formats the current time with the server's culture settings.
-            sqlComInsert.Parameters.AddWithValue("@Date", CStr(Now()))
+            sqlComInsert.Parameters.AddWithValue("@Date", Now())
             sqlComInsert.Parameters.AddWithValue("@Description", strDescription)
             sqlComInsert.Parameters.AddWithValue("@StartDate", startDate)
             sqlComInsert.Parameters.AddWithValue("@EndDate", endDate)
@@ -184,7 +184,7 @@ Public Class NewTask
             sqlComInsert.Parameters.AddWithValue("@IsForward", DbValue(IsForwarded))
             sqlComInsert.Parameters.AddWithValue("@ProjectID", DbValue(ProjectID))
             sqlconn.Open()
-            sqlComInsert.ExecuteNonQuery()
+            Session("TaskID") = sqlComInsert.ExecuteScalar()
         End Using
     End Sub
 

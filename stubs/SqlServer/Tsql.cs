@@ -373,6 +373,7 @@ static class Tsql
             }
             if ((u == "GETDATE" || u == "GETUTCDATE") && empty) { Put(u == "GETDATE" ? "(datetime('now','localtime'))" : "(datetime('now'))"); i += 2; continue; }
             if (u == "SCOPE_IDENTITY" && empty) { Put("last_insert_rowid()"); i += 2; continue; }
+            if (u == "WITH" && call && i > 0 && l[i - 1].IsName) { i = Match(l, i + 1); continue; } // table hints: SQLite writes one at a time
             if (call && u is "ISNULL" or "LEN" or "SUBSTRING") { Put(u == "ISNULL" ? "IFNULL" : u == "LEN" ? "LENGTH" : "SUBSTR"); continue; }
             if (t.IsName && !call && t.Text.Equals("sysobjects", StringComparison.OrdinalIgnoreCase) && !(i > 0 && l[i - 1].Is(".")))
             {

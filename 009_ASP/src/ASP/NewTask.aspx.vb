@@ -1428,9 +1428,9 @@ Partial Class newtask_aspx
         minutesEdit.ID = "cbMinutes"
         minutesEdit.Height = New Unit(21.0, UnitType.Pixel)
         minutesEdit.Increment = 5D
-        ' Minutes step by 5 between 0 and 55. The value set in data binding is the current minute
+        ' Minutes step by 5 up to 59. The value set in data binding is the current minute
         ' itself, not a multiple of 5.
-        minutesEdit.MaxValue = 55D
+        minutesEdit.MaxValue = 59D
         minutesEdit.MinValue = 0D
         minutesEdit.NumberType = SpinEditNumberType.Float
         minutesEdit.Width = New Unit(40.0, UnitType.Pixel)
