@@ -50,6 +50,8 @@ Public Class Search
 
         Dim filter As String
         If CType(Session("AdminStatus"), Boolean) Then
+            ' An admin searches the tasks of the user chosen on the task list.
+            If Session("SelectedUser") IsNot Nothing Then UserID = CStr(Session("SelectedUser"))
             filter = "AND AssignedToID = @UserID "
             dsTasks.SelectParameters.Add(New Parameter("UserID", TypeCode.String, UserID) With {.ConvertEmptyStringToNull = False})
         Else

@@ -107,10 +107,10 @@ Public Class TaskTests
         ReadDatabase("UPDATE Messages SET Active = 1 WHERE ProjectID = 1")
         Try
             Dim html As String = browser.LogIn()
-            Assert.Contains("id=""ctl00_ContentPlaceHolder1_PopUpMessage"" widht=""300"">", html)
+            Assert.Contains("id=""ctl00_ContentPlaceHolder1_PopUpMessage"" width=""300"">", html)
             Assert.Contains(message, html)
             html = browser.Post(New Dictionary(Of String, String) From {{P & "PopUpMessage$btnClose", "Close"}})
-            Assert.Contains("id=""ctl00_ContentPlaceHolder1_PopUpMessage"" widht=""300"" style=""display:none;"">", html)
+            Assert.Contains("id=""ctl00_ContentPlaceHolder1_PopUpMessage"" width=""300"" style=""display:none;"">", html)
             Assert.DoesNotContain(message, browser.Get("Default.aspx"))
         Finally
             ReadDatabase("UPDATE Messages SET Active = 0 WHERE ProjectID = 1")
@@ -176,10 +176,17 @@ Public Class TaskTests
         Dim html As String = browser.Post(New Dictionary(Of String, String) From {{P & "tbTaskID", word.ToUpperInvariant()}, {P & "btnOpen", "Search"}})
         Dim links = Text.RegularExpressions.Regex.Matches(html, "<a href='(TaskDescription.aspx\?ID=\d+)'>")
         Assert.Equal(4, links.Count)
+        Dim number = Text.RegularExpressions.Regex.Match(html, "<a href='TaskDescription.aspx\?ID=(\d+)'>\s*(\d+)\s*</a>")
+        Assert.Equal(ReadDatabase("SELECT TaskID FROM Tasks WHERE ID = " & number.Groups(1).Value).ToString(), number.Groups(2).Value) ' the task's number, not its row's
         Assert.Contains("Title " & word, browser.Get(links(0).Groups(1).Value))
         Open(browser, "Search.aspx?Search=" & word)
         html = browser.Post(New Dictionary(Of String, String) From {{P & "tbTaskID", Unique("none")}, {P & "btnOpen", "Search"}})
         Assert.Contains("No data to display", html)
         Assert.DoesNotContain("TaskDescription.aspx?ID=", html)
+        ' An admin searches the tasks of the user chosen on the task list.
+        NewTask(browser, "Theirs " & word, assignee:=AddUser("searched"))
+        browser.Get("Default.aspx")
+        Filter(browser, "cbUsers", "0", AddUser("searched"))
+        Assert.Contains("Theirs " & word, browser.Get("Search.aspx?Search=" & word))
     End Sub
 End Class

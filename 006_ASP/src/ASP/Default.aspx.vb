@@ -298,10 +298,10 @@ Public Class _default_aspx
         Dim Container As GridViewDataItemTemplateContainer
         Dim target As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
         Container = CType(target.BindingContainer, GridViewDataItemTemplateContainer)
-        ' Both bound slots take the row's ID, so the link text is the ID and not TaskID. Sorting
-        ' still follows the column's FieldName, TaskID.
+        ' The link goes to the row's ID; its text is the task number, TaskID, which the column's
+        ' FieldName also sorts by.
         target.SetDataBoundString(0, System.Convert.ToString(Me.Eval("ID"), CultureInfo.CurrentCulture))
-        target.SetDataBoundString(1, System.Convert.ToString(Me.Eval("ID"), CultureInfo.CurrentCulture))
+        target.SetDataBoundString(1, System.Convert.ToString(Me.Eval("TaskID"), CultureInfo.CurrentCulture))
     End Sub
 
     Private Sub __BuildControl__control20(ByVal __ctrl As Control)
@@ -645,7 +645,7 @@ Public Class _default_aspx
         ' View state is off, so the popup's server-side state is not carried across postbacks.
         popup.EnableViewState = False
         popup.HeaderText = "Message from administrator"
-        CType(popup, IAttributeAccessor).SetAttribute("widht", "300")
+        CType(popup, IAttributeAccessor).SetAttribute("width", "300")
         popup.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
         popup.CssPostfix = "BlackGlass"
         popup.ImageFolder = "~/App_Themes/BlackGlass/{0}/"

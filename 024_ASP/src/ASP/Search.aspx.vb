@@ -140,8 +140,8 @@ Namespace ASP
         End Function
 
         Private Function __BuildControl__control5() As Global.System.Web.UI.DataBoundLiteralControl
-            ' Three static strings and two bound strings alternate. For ID 42 the output is <a
-            ' href='TaskDescription.aspx?ID=42'>42</a>.
+            ' Three static strings and two bound strings alternate. For ID 42 of task 7 the output is
+            ' <a href='TaskDescription.aspx?ID=42'>7</a>.
             Dim ctrl As DataBoundLiteralControl = New DataBoundLiteralControl(3, 2)
             ctrl.TemplateControl = Me
             ctrl.SetStaticString(0, vbCrLf & "                                            <a href='TaskDescription.aspx?ID=")
@@ -155,10 +155,10 @@ Namespace ASP
             Dim Container As Global.DevExpress.Web.ASPxGridView.GridViewDataItemTemplateContainer
             Dim target As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             Container = CType(target.BindingContainer, Global.DevExpress.Web.ASPxGridView.GridViewDataItemTemplateContainer)
-            ' Both the link target and the link text come from ID, the key of the version row. The
-            ' column's FieldName TaskID is what the grid binds to.
+            ' The link target is ID, the key of the version row; the link text is the task number,
+            ' TaskID, which the column's FieldName binds, sorts and filters by.
             target.SetDataBoundString(0, System.Convert.ToString(Me.Eval("ID"), System.Globalization.CultureInfo.CurrentCulture))
-            target.SetDataBoundString(1, System.Convert.ToString(Me.Eval("ID"), System.Globalization.CultureInfo.CurrentCulture))
+            target.SetDataBoundString(1, System.Convert.ToString(Me.Eval("TaskID"), System.Globalization.CultureInfo.CurrentCulture))
         End Sub
 
         Private Sub __BuildControl__control4(ByVal __ctrl As Global.System.Web.UI.Control)
