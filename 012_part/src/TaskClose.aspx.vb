@@ -66,6 +66,8 @@ Public Class TaskClose
             If Session("SelectedUser") IsNot Nothing Then pCurrentUser = Session("SelectedUser")
             SQLexec.dbInsert(Session("currentTaskID"), "TaskID", "VerID", e.NewValues("Title"), "TypeID", "PriorityID", "StatusID", "ReasonID", pCurrentUser, Session("currentUser"), Replace(e.NewValues("Description"), "<br />", vbLf), "StartDate", "EndDate", 0, 1, "RemainderDate", "SendEmail", "IsForward")
         Catch ex As Exception
+            Session.Remove("JustSubmitted") 'not closed: the error shows, and the next Close tries again
+            Throw
         End Try
 
         e.Cancel = True

@@ -74,7 +74,8 @@ Public Class TaskStatus
 
 
         Catch
-
+            Session.Remove("JustSubmitted") 'not saved: the error shows, and the next Save tries again
+            Throw
         End Try
         e.Cancel = True
     End Sub

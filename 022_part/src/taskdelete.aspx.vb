@@ -85,6 +85,8 @@ Partial Public Class TaskDelete
             Call SQLexec.ExecuteNonQuery("DELETE FROM HistoryLog WHERE TaskID = " & SqlNumber(Session("TaskID")))
             Call SQLexec.ExecuteNonQuery("DELETE FROM Tasks WHERE TaskID = " & SqlNumber(Session("TaskID")) & " AND ProjectID = " & SqlNumber(Session("ProjectID")))
         Catch
+            Session.Remove("JustSubmitted") 'not deleted: the error shows, and the next Delete tries again
+            Throw
         End Try
 
         ' The rows and files are already removed above, so cancelling keeps the data source from
