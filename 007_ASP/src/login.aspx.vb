@@ -110,13 +110,14 @@ Public Class _Default
                 ' element's text node, so Value holds the version text.
                 If textRead.Name.Contains("Program_Version") Then
                     textRead.Read()
+                    strVer = textRead.Value
                     Exit While
                 End If
             End While
-            ' If no matching element exists, the loop stops at end of stream and that Value
-            ' replaces the SYSVER setting. Any exception keeps the SYSVER value.
-            strVer = textRead.Value
+            ' If no matching element exists, or on any exception, the SYSVER value is kept.
         Catch ex As Exception
+        Finally
+            If textRead IsNot Nothing Then textRead.Close() 'and its connection
         End Try
         Return strVer
     End Function

@@ -164,8 +164,8 @@ Partial Public Class Reports
 
     Protected Sub btnGenerate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGenerate.Click
         ' Page_Load has already built the report from the posted choices before this handler runs,
-        ' so this only stores them for later requests.
-        tblReport.Visible = True
+        ' so this only shows it, unless Page_Load found no tasks, and stores them for later requests.
+        tblReport.Visible = Not lblNoData.Visible
 
         'Save history for comboboxes
         saveComboBox(cbxPriority)

@@ -24,7 +24,7 @@ Namespace ASP
             __ctrl.OldValuesParameterFormatString = "original_{0}"
             __ctrl.SelectCommand = "SELECT Tasks.ID, Tasks.TaskID, Tasks.VerID, Tasks.Title, Tasks.StatusID, Tasks.Creat" & _
                 "edByID, Tasks.Date, Tasks.Description, Tasks.StartDate, Tasks.EndDate, Users.Fir" & _
-                "stName + ' ' + Users.LastName AS AssignedTo, Tasks.ReasonID FROM Tasks INNER JOI" & _
+                "stName + ' ' + Users.LastName AS AssignedTo, Tasks.AssignedToID, Tasks.ReasonID FROM Tasks INNER JOI" & _
                 "N Users ON Tasks.AssignedToID = Users.ID"
             __ctrl.ConnectionString = System.Convert.ToString(System.Web.Compilation.ConnectionStringsExpressionBuilder.GetConnectionString("IssueTrackingConnectionString"), System.Globalization.CultureInfo.CurrentCulture)
 
@@ -541,7 +541,7 @@ Namespace ASP
             defaultNamingContainer = CType(target.BindingContainer, System.Web.UI.IDataItemContainer)
 
             If (Not Me.Page.GetDataItem() Is Nothing) Then
-                target.Value = Eval("AssignedTo")
+                target.Value = Eval("AssignedToID")
             End If
         End Sub
 
