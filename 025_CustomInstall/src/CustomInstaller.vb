@@ -118,7 +118,9 @@ Imports System.Runtime.InteropServices
             ' then throws.
             Dim stream As IO.Stream = Asm.GetManifestResourceStream(Asm.GetName().Name & "." & Name)
             newReader = New IO.StreamReader(stream)
-            Return newReader.ReadToEnd()
+            Using newReader 'closes the resource stream too
+                Return newReader.ReadToEnd()
+            End Using
         Catch x As Exception
             MsgBox("In GetSQL: " & x.Message)
             logToFile("Error in GetSQL", Name)

@@ -9,7 +9,7 @@ namespace DevExpress.XtraReports.UI {
 	public class TruncatedControlScripts : XRScriptsBase {
 		protected string locationChanged = string.Empty;
 		protected string parentChanged = string.Empty;
-		private string printOnPage = string.Empty;
+		protected string printOnPage = string.Empty;
 
 		internal TruncatedControlScripts(XRControl control) {
 		}

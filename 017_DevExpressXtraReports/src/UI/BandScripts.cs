@@ -24,7 +24,7 @@ namespace DevExpress.XtraReports.UI {
 		}
 		[Browsable(false), EditorBrowsable(EditorBrowsableState.Never), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
 		public override string OnPrintOnPage {
-			get { return parentChanged; }
+			get { return printOnPage; }
 			set { }
 		}
 		/// <summary>
