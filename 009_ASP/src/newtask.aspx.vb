@@ -34,11 +34,9 @@ Public Class NewTask
         e.Values("CreatedByID") = Session("currentUser")
         e.Values("Date") = Now()
 
-        ' The next TaskID is one above the current maximum. InsertNewTask takes it again in the
-        ' insert itself, so that two tasks sent at once get two numbers, and keeps that one in
-        ' Session so the creation log below can refer to the new task.
-        Dim IssueID As String = SQLexec.Read("Select Max(TaskID) + 1 From Tasks")
-        e.Values("TaskID") = IssueID
+        ' The next TaskID is one above the current maximum. InsertNewTask takes it in the insert
+        ' itself, so that two tasks sent at once get two numbers, and keeps it in Session so the
+        ' creation log below can refer to the new task.
         ' InsertNewTask replaces StatusID and ReasonID with the first status and reason rows of
         ' the project, so these 1 values never reach the table.
         e.Values("StatusID") = 1   ' Start status
@@ -161,10 +159,9 @@ Public Class NewTask
 
 
         Dim dbConnection As String = System.Web.Configuration.WebConfigurationManager.ConnectionStrings("IssueTrackingConnectionString").ToString()
-        ' The Using block closes the connection even when ExecuteNonQuery throws.
+        ' The Using block closes the connection even when ExecuteScalar throws.
         Using sqlconn As New Data.SqlClient.SqlConnection(dbConnection)
             Dim sqlComInsert As New Data.SqlClient.SqlCommand(strInsert, sqlconn)
-            sqlComInsert.Parameters.AddWithValue("@TaskID", DbValue(strTaskID))
             sqlComInsert.Parameters.AddWithValue("@VerID", DbValue(strVerID))
             sqlComInsert.Parameters.AddWithValue("@Title", strTitle)
             sqlComInsert.Parameters.AddWithValue("@TypeID", DbValue(strTypeID))
