@@ -21,8 +21,7 @@ Public Class SQLexec
 	End Sub
 	Public Shared Function GetVersion() As String
 		Dim strSql As String = "SELECT Value FROM System WHERE Name = 'Ver'"
-		Dim tmp As String = SQLexec.Read(strSql)
-		Return tmp
+		Return SQLexec.Read(strSql)
 	End Function
 
 	''' <summary>
@@ -110,12 +109,12 @@ Public Class SQLexec
 	''' Проверяет строку на наличие специальных символов, функция возвращает Строку
 	''' </summary>
 	Public Shared Function ConvertStr(ByVal inputStr As String) As String
-		Dim strResult As String = inputStr 'its callers pass the text on as a SQL parameter: quotes stay as typed
+		'its callers pass the text on as a SQL parameter: quotes stay as typed
 
-		If strResult.Length = 0 Then
+		If inputStr.Length = 0 Then
 			Return "N/A"
 		Else
-			Return strResult
+			Return inputStr
 		End If
 	End Function
 
@@ -162,7 +161,7 @@ Public Class SQLexec
 		Dim strName As String
 		Dim strTable As String
 		For Each match In matchCollection
-			strTemp = match.ToString().ToString()
+			strTemp = match.ToString()
 			intPos = strTemp.IndexOf(":")
 			strID = strTemp.Substring(intPos + 1, strTemp.Length - intPos - 2)
 			strTable = strTemp.Substring(1, intPos - 1)
@@ -252,8 +251,8 @@ Public Class SQLexec
 		If strTitle Is Nothing Then strTitle = ""
 		If strDescription Is Nothing Then strDescription = ""
 		Dim sqlstr As String
-		Dim tmp As String = "WHERE ID=@CurrentTaskID"
-		If strCurrentTaskID = 0 Then tmp = ""
+		Dim whereClause As String = "WHERE ID=@CurrentTaskID"
+		If strCurrentTaskID = 0 Then whereClause = ""
 		Dim startDateValue As String = Nothing
 		' A value that is not its column's own name goes in as a parameter; the name copies the column.
 		Dim values As New Dictionary(Of String, String)
@@ -303,14 +302,14 @@ Public Class SQLexec
 		 ",ProjectID" & _
 		 ")  SELECT (" & Column(strTaskID, "TaskID") & ") ,(" & Column(strVerID, "VerID") & " + 1) ,(@Title) ,(" & Column(strTypeID, "TypeID") & ") ,(" & Column(strPriorityID, "PriorityID") & ") ,(" & Column(strStatusID, "StatusID") & ") ,(" & Column(strReasonID, "ReasonID") & ") ,(" & _
 		 Column(strAssignedToID, "AssignedToID") & ") ,(" & Column(strCreatedByID, "CreatedByID") & ") ,(Date) as Date ,(@Description) ,(" & strStartDate & ") ,(" & strEndDate & ") ,(" & intDeleted & _
-		 ") ,(" & intClosed & ")  ,(" & Column(strRemainderDate, "RemainderDate") & ") ,(" & Column(strSendEmail, "SendEmail") & ") ,(" & Column(IsForwarded, "IsForward") & ") ,(ProjectID) FROM Tasks " & tmp
+		 ") ,(" & intClosed & ")  ,(" & Column(strRemainderDate, "RemainderDate") & ") ,(" & Column(strSendEmail, "SendEmail") & ") ,(" & Column(IsForwarded, "IsForward") & ") ,(ProjectID) FROM Tasks " & whereClause
 		Dim connectionString As String = WebConfigurationManager.ConnectionStrings("IssueTrackingConnectionString").ToString()
 		Dim cnStandard As New SqlConnection(connectionString)
 		Try
 			Dim Command As New SqlCommand(sqlstr, cnStandard)
 			Command.Parameters.AddWithValue("@Title", strTitle)
 			Command.Parameters.AddWithValue("@Description", strDescription)
-			If tmp <> "" Then Command.Parameters.AddWithValue("@CurrentTaskID", strCurrentTaskID)
+			If whereClause <> "" Then Command.Parameters.AddWithValue("@CurrentTaskID", strCurrentTaskID)
 			If startDateValue IsNot Nothing Then Command.Parameters.AddWithValue("@StartDate", startDateValue)
 			If endDateValue IsNot Nothing Then Command.Parameters.AddWithValue("@EndDate", endDateValue)
 			For Each pair As KeyValuePair(Of String, String) In values
