@@ -6,7 +6,7 @@ using DevExpress.XtraReports.Native;
 
 namespace DevExpress.XtraReports.UI {
 	/// <summary>
-	/// Hides the inherited location and parent handler scripts so bands do not offer them in the
+	/// Hides the inherited location, parent and print-on-page handler scripts so bands do not offer them in the
 	/// property grid or serialize them.
 	/// </summary>
 	public class BandScripts : TruncatedControlScripts {
