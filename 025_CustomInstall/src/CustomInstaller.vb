@@ -13,7 +13,7 @@ Imports System.Runtime.InteropServices
 
     Dim masterConnection As New SqlConnection
     Dim strCreateDB As String
-    Dim strConnString As New SqlConnection
+    Dim dbConnection As New SqlConnection
     Dim objReader As IO.StreamReader
 
     Dim cmdCreateTbls As New SqlCommand
@@ -114,7 +114,7 @@ Imports System.Runtime.InteropServices
         Try
             Dim newReader As IO.StreamReader
             ' The resource name is the assembly name, a dot, then the file name, e.g.
-            ' "Setup.DBTables.sql". A missing resource gives Nothing, and the reader constructor
+            ' "CustomInstall.DBTables.sql". A missing resource gives Nothing, and the reader constructor
             ' then throws.
             Dim stream As IO.Stream = Asm.GetManifestResourceStream(Asm.GetName().Name & "." & Name)
             newReader = New IO.StreamReader(stream)
@@ -236,7 +236,7 @@ End Sub
         Dim InstDir As String = IO.Path.GetDirectoryName(Asm.Location)
         ' Append creates the file on first use, next to the installer assembly.
         Using fs As New IO.FileStream(InstDir & "\ITMInstallLog.txt", IO.FileMode.Append)
-            Using sr As New IO.StreamWriter(CType(fs, IO.Stream))
+            Using sr As New IO.StreamWriter(fs)
                 sr.WriteLine(strLogTitle & " at " & Now.ToString & ": " & strLogValue)
             End Using
         End Using
@@ -251,21 +251,21 @@ End Sub
             Dim Asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
 
             ' This will create the database.
-            strConnString.ConnectionString = My.Settings.masterConnectionString
+            dbConnection.ConnectionString = My.Settings.masterConnectionString
             ' This name must match the Initial Catalog below.
             strCreateDB = "CREATE DATABASE [IssueTracking];"
-            ExecuteQuery(strConnString.ConnectionString, cmdNewDB, strCreateDB)
+            ExecuteQuery(dbConnection.ConnectionString, cmdNewDB, strCreateDB)
 
             ' Create tables.
-            strConnString.ConnectionString = My.Settings.masterConnectionString & _
+            dbConnection.ConnectionString = My.Settings.masterConnectionString & _
                 "Initial Catalog=IssueTracking"
-            ExecuteQuery(strConnString.ConnectionString, cmdCreateTbls, GetSql(Asm, "DBTables.sql"))
+            ExecuteQuery(dbConnection.ConnectionString, cmdCreateTbls, GetSql(Asm, "DBTables.sql"))
         Catch x As Exception
             MsgBox(x.Message, , "ITM Install")
             Exit Sub
         Finally
-            If strConnString.State = ConnectionState.Open Then
-                strConnString.Close()
+            If dbConnection.State = ConnectionState.Open Then
+                dbConnection.Close()
             End If
         End Try
     End Sub
@@ -275,10 +275,10 @@ End Sub
     ''' and CreateDB's Finally closes the connection instead.
     ''' </summary>
     Private Sub ExecuteQuery(ByVal strConn As String, ByVal sqlCmd As SqlCommand, ByVal strQuery As String)
-        strConnString.ConnectionString = strConn
-        sqlCmd = New SqlCommand(strQuery, strConnString)
-        strConnString.Open()
+        dbConnection.ConnectionString = strConn
+        sqlCmd = New SqlCommand(strQuery, dbConnection)
+        dbConnection.Open()
         sqlCmd.ExecuteNonQuery()
-        strConnString.Close()
+        dbConnection.Close()
     End Sub
 End Class
