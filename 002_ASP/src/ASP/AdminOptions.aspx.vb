@@ -15,22 +15,22 @@ Namespace ASP
         Inherits AdminOptions
         Implements System.Web.IHttpHandler
 
-        Private Shared initialized As Boolean
-        Private Shared stringResource As Object
-        Private Shared fileDependencies As Object
+        Private Shared __initialized As Boolean
+        Private Shared __stringResource As Object
+        Private Shared __fileDependencies As Object
 
         Public Sub New()
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/AdminOptions.aspx"
-            If Not initialized Then
-                stringResource = Me.ReadStringResource()
+            If Not __initialized Then
+                __stringResource = Me.ReadStringResource()
                 Dim dependencies(3) As String
                 dependencies(0) = "~/AdminOptions.aspx"
                 dependencies(1) = "~/Main.master"
                 dependencies(2) = "~/Main.master.vb"
                 dependencies(3) = "~/AdminOptions.aspx.vb"
-                fileDependencies = Me.GetWrappedFileDependencies(dependencies)
-                initialized = True
+                __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
+                __initialized = True
             End If
             Me.Server.ScriptTimeout = 30000000
         End Sub
@@ -1438,9 +1438,9 @@ Namespace ASP
 
         Protected Overrides Sub FrameworkInitialize()
             MyBase.FrameworkInitialize()
-            Me.SetStringResourcePointer(stringResource, 0)
+            Me.SetStringResourcePointer(__stringResource, 0)
             Me.BuildControlTree(Me)
-            Me.AddWrappedFileDependencies(fileDependencies)
+            Me.AddWrappedFileDependencies(__fileDependencies)
             Me.Request.ValidateInput()
         End Sub
 
