@@ -10,17 +10,17 @@ Namespace ASP
     Public Class adminprojects_aspx
         Inherits Global.AdminProjects
 
-        Private Shared initialized As Boolean
-        Private Shared stringResource As Object
-        Private Shared fileDependencies As Object
+        Private Shared __initialized As Boolean
+        Private Shared __stringResource As Object
+        Private Shared __fileDependencies As Object
 
         Public Sub New()
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/AdminProjects.aspx"
             ' Shared state is filled in once, by the first instance in the application domain.
             ' Later instances reuse the resource and the dependency list.
-            If Not initialized Then
-                stringResource = Me.ReadStringResource()
+            If Not __initialized Then
+                __stringResource = Me.ReadStringResource()
                 ' The page depends on these four files. A change to any of them invalidates the
                 ' page and causes a rebuild.
                 Dim dependencies(3) As String
@@ -28,8 +28,8 @@ Namespace ASP
                 dependencies(1) = "~/Main.master"
                 dependencies(2) = "~/Main.master.vb"
                 dependencies(3) = "~/AdminProjects.aspx.vb"
-                fileDependencies = Me.GetWrappedFileDependencies(dependencies)
-                initialized = True
+                __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
+                __initialized = True
             End If
             ' ScriptTimeout is in seconds.
             Me.Server.ScriptTimeout = 30000000
@@ -1017,9 +1017,9 @@ Namespace ASP
             MyBase.FrameworkInitialize()
             ' Must come before BuildControlTree, because CreateResourceBasedLiteralControl reads
             ' its text through this pointer.
-            Me.SetStringResourcePointer(stringResource, 0)
+            Me.SetStringResourcePointer(__stringResource, 0)
             Me.BuildControlTree(Me)
-            Me.AddWrappedFileDependencies(fileDependencies)
+            Me.AddWrappedFileDependencies(__fileDependencies)
             ' Marks the request so that its form, query string and cookies are checked for
             ' dangerous input when they are first read.
             Me.Request.ValidateInput()
