@@ -10,7 +10,7 @@ Partial Class AdminProjects
 
         Helper.LoginCheck(Session, Response)
 
-        CType(Me.Master.FindControl("tblLeftMenuOptions"), Control).Visible = True
+        Me.Master.FindControl("tblLeftMenuOptions").Visible = True
 
         isAdminUser()
 
