@@ -73,12 +73,10 @@ Public Class Default_aspx
     End Sub
 
     Private Function GetKeyValue() As String
-        Dim strTask_ID As String = Request.QueryString("Task_ID")
-        Return strTask_ID
+        Return Request.QueryString("Task_ID")
     End Function
 
     Private Sub isAdminUser()
-        Dim admin As String = Session.Item("AdminStatus")
         If Session.Item("AdminStatus") Then
             lblAdminAccess.Visible = True
             cbUsers.Visible = True

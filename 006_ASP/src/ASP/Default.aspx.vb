@@ -283,7 +283,7 @@ Public Class _default_aspx
 
     Private Function __BuildControl__control21() As DataBoundLiteralControl
         ' The 3 static strings and 2 bound strings render interleaved as static0, bound0, static1,
-        ' bound1, static2. For ID 42 this gives <a href='TaskDescription.aspx?ID=42'>42</a>,
+        ' bound1, static2. For ID 42 with TaskID 7 this gives <a href='TaskDescription.aspx?ID=42'>7</a>,
         ' wrapped in whitespace.
         Dim literal As New DataBoundLiteralControl(3, 2)
         literal.TemplateControl = Me
