@@ -1,9 +1,19 @@
 Option Strict On
 Option Explicit On
 
+Imports System.Web
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+Imports System.Web.UI.HtmlControls
+Imports DevExpress.Web.ASPxNavBar
+Imports DevExpress.Web.ASPxClasses
+Imports DevExpress.Web.ASPxEditors
 
 Namespace ASP
 
+''' <summary>
+''' Main.master Class
+''' </summary>
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _
 Partial Public Class main_master
     Inherits Global.MasterPage
