@@ -158,9 +158,9 @@ Public Class NewTask
         strInsert = strInsert & "; SELECT TaskID FROM Tasks WHERE ID = SCOPE_IDENTITY()"
 
 
-        Dim dbConnection As String = System.Web.Configuration.WebConfigurationManager.ConnectionStrings("IssueTrackingConnectionString").ToString()
+        Dim connectionString As String = System.Web.Configuration.WebConfigurationManager.ConnectionStrings("IssueTrackingConnectionString").ToString()
         ' The Using block closes the connection even when ExecuteScalar throws.
-        Using sqlconn As New Data.SqlClient.SqlConnection(dbConnection)
+        Using sqlconn As New Data.SqlClient.SqlConnection(connectionString)
             Dim sqlComInsert As New Data.SqlClient.SqlCommand(strInsert, sqlconn)
             sqlComInsert.Parameters.AddWithValue("@VerID", DbValue(strVerID))
             sqlComInsert.Parameters.AddWithValue("@Title", strTitle)
