@@ -214,7 +214,8 @@ Partial Class newtask_aspx
     End Sub
 
     ''' <summary>
-    ''' dsTasks feeds dvEdit. Only InsertCommand is exercised by the Insert button.
+    ''' dsTasks feeds dvEdit. Its InsertCommand is not run: the page's ItemInserting handler
+    ''' writes the task itself and cancels the insert.
     ''' </summary>
     Private Function __BuildControldsTasks() As SqlDataSource
         Dim source As New SqlDataSource()
@@ -1482,7 +1483,8 @@ Partial Class newtask_aspx
 
     ''' <summary>
     ''' CommandName "Insert" makes the DetailsView validate the page, collect values through the
-    ''' extract methods, and call dsTasks.Insert. No click handler is needed for the insert itself.
+    ''' extract methods, and raise ItemInserting, where the page writes the task. No click handler
+    ''' is needed for the insert itself.
     ''' </summary>
     Private Function __BuildControl__control152() As ASPxButton
         Dim insertButton As New ASPxButton()
