@@ -99,7 +99,7 @@ Partial Public Class Reports
 
         Finally
             If da IsNot Nothing Then
-                DirectCast(da, IDisposable).Dispose()
+                da.Dispose()
             End If
         End Try
 
@@ -108,8 +108,6 @@ Partial Public Class Reports
     End Sub
 
     Private Sub isAdminUser()
-        Dim AdminConfirmation As String = Session.Item("AdminStatus")
-
         If CBool(Session("AdminStatus")) = True Then 'Only Admins are able to see unassigned tasks
             lblAdminAccess.Visible = True
             cbUsers.Visible = True
@@ -130,7 +128,6 @@ Partial Public Class Reports
             textFilter = "AND Tasks.ProjectID = " & Session.Item("ProjectID") & " AND AssignedToID = " & Session.Item("currentUser")
         End If
 
-        Dim val As String
         ' The "(All)" item has a Nothing value, which toSqlNumber would reject, so "(All)" or
         ' empty text adds no condition.
         If cbxType.Text.ToLower <> "(all)" And cbxType.Text.ToLower <> "" Then
@@ -148,9 +145,7 @@ Partial Public Class Reports
         ' Single quotes are doubled so the literal stays closed, e.g. O'Brien becomes O''Brien.
         ' With % on both sides this is a substring match, and an empty title matches every
         ' non-null title.
-        val = textFilter & " AND LOWER(Title) LIKE '%" & tbxTitle.Text.Replace("'", "''") & "%'"
-
-        Return val
+        Return textFilter & " AND LOWER(Title) LIKE '%" & tbxTitle.Text.Replace("'", "''") & "%'"
     End Function
 
     Private Function toSqlNumber(ByVal value As Object) As String
