@@ -29,8 +29,8 @@ Public Class TaskClose
         Helper.LoginCheck(Session, Response) 'check that user is logged in. If not redirect
         If Not IsPostBack Then
             Session.Remove("JustSubmitted")
-            Dim mstr As String = "  WHERE Tasks.ID=@currentTaskID" & (isAdminUser()) & " AND Tasks.ProjectID = @ProjectID"
-            dsTasks.SelectCommand &= mstr
+            Dim whereClause As String = "  WHERE Tasks.ID=@currentTaskID" & (isAdminUser()) & " AND Tasks.ProjectID = @ProjectID"
+            dsTasks.SelectCommand &= whereClause
             dsTasks.SelectParameters.Add("currentTaskID", CStr(Session("currentTaskID")))
             dsTasks.SelectParameters.Add("ProjectID", CStr(Session("ProjectID")))
         End If
@@ -48,7 +48,6 @@ Public Class TaskClose
         End If
     End Sub
     Private Function isAdminUser() As String
-        Dim pAdminStatus As String = Session("AdminStatus")
         If Session("AdminStatus") Then
             Return ""
         Else
