@@ -26,8 +26,8 @@ Partial Public Class TaskDescription
         Dim taskKey As Integer = 0
         Integer.TryParse(CStr(Request.QueryString("ID")), taskKey)
         'The task, its attachments and uploads take one filter: a task that is not the user's is not opened
-        Dim AdmF As String = "  WHERE ID='" & taskKey & "'" & isAdminUser() & " AND Tasks.ProjectID = " & Session("ProjectID")
-        Session("TaskID") = SQLexec.Read("SELECT TaskID FROM Tasks" & AdmF)
+        Dim whereClause As String = "  WHERE ID='" & taskKey & "'" & isAdminUser() & " AND Tasks.ProjectID = " & Session("ProjectID")
+        Session("TaskID") = SQLexec.Read("SELECT TaskID FROM Tasks" & whereClause)
         If Session("TaskID") = "" Then Response.Redirect("Default.aspx")
 
         'If page loaded first time - reset the marker
@@ -39,7 +39,7 @@ Partial Public Class TaskDescription
         End If
 
         'Add filter, on postbacks too, since a postback may bind the details view again
-        dsTasks.SelectCommand += AdmF
+        dsTasks.SelectCommand += whereClause
 
 
         'Add filter to downloads
@@ -56,8 +56,6 @@ Partial Public Class TaskDescription
 
     'check if select all roles
     Private Function isAdminUser() As String
-
-        Dim strF As String = CType(Session("AdminStatus"), String)
 
         If CType(Session("AdminStatus"), Boolean) = True Then
             Return ""
