@@ -15,16 +15,16 @@ Public Class TaskForward
             'see the other occurrence of this below near btnSend_Click
             Session.Remove("JustSubmitted")
 
-            Dim s As String
+            Dim whereClause As String
 
-            s = "" & _
+            whereClause = "" & _
              "" & _
              "  WHERE Tasks.ID='" & Replace(CStr(Session("currentTaskID")), "'", "''") & "'" & _
              isAdminUser() & _
              " AND Tasks.ProjectID = '" & Replace(CStr(Session("ProjectID")), "'", "''") & "'"
             ' The added text starts with WHERE, so the configured SelectCommand must end before
             ' any WHERE clause.
-            dsTasks.SelectCommand = dsTasks.SelectCommand + s
+            dsTasks.SelectCommand = dsTasks.SelectCommand + whereClause
         End If
 
         Me.Title += "Task Forward"

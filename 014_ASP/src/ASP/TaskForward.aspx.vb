@@ -497,7 +497,7 @@ Namespace ASP
         End Sub
 
         Private Sub __BuildControl__control29(ByVal __ctrl As DevExpress.Web.ASPxEditors.ValidationSettings)
-            __ctrl.ErrorDisplayMode = CType(1, DevExpress.Web.ASPxEditors.ErrorDisplayMode)
+            __ctrl.ErrorDisplayMode = DevExpress.Web.ASPxEditors.ErrorDisplayMode.ImageWithTooltip
             __ctrl.ErrorText = "Error has occurred"
             __BuildControl__control30(__ctrl.RequiredField)
             __BuildControl__control31(__ctrl.ErrorFrameStyle)
@@ -611,7 +611,7 @@ Namespace ASP
         End Sub
 
         Private Sub __BuildControl__control39(ByVal __ctrl As DevExpress.Web.ASPxEditors.ValidationSettings)
-            __ctrl.ErrorDisplayMode = CType(1, DevExpress.Web.ASPxEditors.ErrorDisplayMode)
+            __ctrl.ErrorDisplayMode = DevExpress.Web.ASPxEditors.ErrorDisplayMode.ImageWithTooltip
             __ctrl.ErrorText = "Error has occurred"
             __BuildControl__control40(__ctrl.RequiredField)
             __BuildControl__control41(__ctrl.ErrorFrameStyle)
@@ -714,7 +714,7 @@ Namespace ASP
         End Sub
 
         Private Sub __BuildControl__control49(ByVal __ctrl As DevExpress.Web.ASPxEditors.ValidationSettings)
-            __ctrl.ErrorDisplayMode = CType(1, DevExpress.Web.ASPxEditors.ErrorDisplayMode)
+            __ctrl.ErrorDisplayMode = DevExpress.Web.ASPxEditors.ErrorDisplayMode.ImageWithTooltip
             __ctrl.ErrorText = "Error has occurred"
             __BuildControl__control50(__ctrl.RequiredField)
             __BuildControl__control51(__ctrl.ErrorImage)
