@@ -19,8 +19,8 @@ Public Class TaskHistory
 
         ' Selects every version that shares the TaskID of the row whose ID is in session
         ' "currentTaskID", newest version first.
-        Dim s$ = " WHERE  TaskID=(SELECT TaskID FROM Tasks WHERE ID=@currentTaskID" & ") ORDER BY VerID DESC"
-        dsTasks.SelectCommand += s
+        Dim whereClause As String = " WHERE  TaskID=(SELECT TaskID FROM Tasks WHERE ID=@currentTaskID" & ") ORDER BY VerID DESC"
+        dsTasks.SelectCommand += whereClause
         dsTasks.SelectParameters.Add(New SessionParameter("currentTaskID", "currentTaskID"))
 
         ' Ties each log entry to the task version it was made against and to that version's
@@ -43,7 +43,7 @@ Public Class TaskHistory
         End With
     End Sub
 
-    Public Shared Function FormatExtension(ByVal strShort$) As String
+    Public Shared Function FormatExtension(ByVal strShort As String) As String
         ' At 150 characters or more "..." is added, while 149 gets none.
         If strShort.Length < 150 Then
             Return SQLexec.GetName(strShort)
