@@ -40,8 +40,6 @@ Public Class TaskStatus
     End Sub
 
     Private Function isAdminUser() As String
-        Dim isAdmin As String = Session("AdminStatus")
-
         If Session("AdminStatus") Then
             Return ""
         Else
@@ -53,9 +51,9 @@ Public Class TaskStatus
         Dim tbNotes As ASPxMemo = dvEdit.FindControl("tbNotes")
         tbNotes.Text = "Comment: " & SQLexec.ConvertStr(tbNotes.Text)
         Try
-            Dim ProfileSUser As String = Session("currentUser")
+            Dim assignedToID As String = Session("currentUser")
             If Session("SelectedUser") IsNot Nothing Then
-                ProfileSUser = Session("SelectedUser")
+                assignedToID = Session("SelectedUser")
             End If
 
             If e.NewValues("StatusID") <> e.OldValues("StatusID") Then
@@ -69,7 +67,7 @@ Public Class TaskStatus
 
             End If
             If e.NewValues("StatusID") <> e.OldValues("StatusID") Or e.NewValues("StartDate") <> e.OldValues("StartDate") Or e.NewValues("EndDate") <> e.OldValues("EndDate") Then
-                SQLexec.dbInsert(Session("currentTaskID"), "TaskID", "VerID", e.NewValues("Title"), "TypeID", "PriorityID", e.NewValues("StatusID"), "ReasonID", ProfileSUser, Session("currentUser"), Replace(e.NewValues("Description"), "<br />", vbLf), e.NewValues("StartDate"), e.NewValues("EndDate"), False, False, "RemainderDate", "SendEmail", "IsForward")
+                SQLexec.dbInsert(Session("currentTaskID"), "TaskID", "VerID", e.NewValues("Title"), "TypeID", "PriorityID", e.NewValues("StatusID"), "ReasonID", assignedToID, Session("currentUser"), Replace(e.NewValues("Description"), "<br />", vbLf), e.NewValues("StartDate"), e.NewValues("EndDate"), False, False, "RemainderDate", "SendEmail", "IsForward")
             End If
 
 

@@ -22,8 +22,7 @@ Namespace ASP
             Me.AppRelativeVirtualPath = "~/TaskStatus.aspx"
             If Not __initialized Then
                 __stringResource = Me.ReadStringResource()
-                Dim dependencies As String() = New String() {"~/TaskStatus.aspx", "~/Main.master", "~/Main.master.vb", "~/TaskStatus.aspx.vb"}
-                __fileDependencies = GetWrappedFileDependencies(dependencies)
+                __fileDependencies = GetWrappedFileDependencies(New String() {"~/TaskStatus.aspx", "~/Main.master", "~/Main.master.vb", "~/TaskStatus.aspx.vb"})
                 __initialized = True
             End If
             Server.ScriptTimeout = 30000000
@@ -77,10 +76,7 @@ Namespace ASP
             label.ApplyStyleSheetSkin(Me)
             label.ID = "lblLogin"
             label.Text = "Tasks \ Status"
-            Dim font As FontInfo = label.Font
-            Dim fontSize As New Unit(11.0, UnitType.Point)
-            Dim fontUnit As New FontUnit(fontSize)
-            font.Size = fontUnit
+            label.Font.Size = New FontUnit(New Unit(11.0, UnitType.Point))
             label.Font.Bold = True
             Return label
         End Function
