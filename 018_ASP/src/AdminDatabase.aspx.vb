@@ -35,8 +35,7 @@ Public Class AdminDatabase
         Title = Title + "BackUp \ Restore"
     End Sub
     Protected Function DisplayPath(ByVal Path As String) As String
-        Dim newPath As String = String.Format("{0}{1}/{2}", Request.ServerVariables("HTTP_HOST"), Request.ApplicationPath, Path)
-        Return newPath
+        Return String.Format("{0}{1}/{2}", Request.ServerVariables("HTTP_HOST"), Request.ApplicationPath, Path)
     End Function
     Private Sub isAdminUser()
         If Session("AdminStatus") Then
@@ -50,14 +49,14 @@ Public Class AdminDatabase
         Dim AllTable As ArrayList = SQLexec.FirstColFromQuery("SELECT [name] FROM sysobjects WHERE type = 'U' AND [name] <> 'System'")
         Dim dbSet As New DataSet("IssueTracking")
         For Each TableName As String In AllTable
-            Dim ds As SqlDataAdapter = New SqlDataAdapter("SELECT * FROM [" & TableName.Replace("]", "]]") & "]", SQLexec.GetConnectionString)
-            ds.Fill(dbSet, TableName)
+            Dim adapter As SqlDataAdapter = New SqlDataAdapter("SELECT * FROM [" & TableName.Replace("]", "]]") & "]", SQLexec.GetConnectionString)
+            adapter.Fill(dbSet, TableName)
         Next
         Dim FileName As String = "Database" + Now.ToString("dd.MM.yyyy(HHmmss)") + ".zip"
         dbSet.WriteXml(Server.MapPath("~/Downloads/BackUp/" & FileName), XmlWriteMode.WriteSchema)
 
         Dim SouceStream As New System.IO.FileStream(Server.MapPath("~/Downloads/BackUp/" & FileName), FileMode.Open)
-        Dim buffer((SouceStream.Length + 1) - 1) As Byte
+        Dim buffer(SouceStream.Length) As Byte
         SouceStream.Read(buffer, 0, buffer.Length)
         SouceStream.Close()
         Dim stream As FileStream = File.Open(Server.MapPath("~/Downloads/BackUp/" & FileName), FileMode.Create)
@@ -83,18 +82,18 @@ Public Class AdminDatabase
         Try
             Dim intLength As Integer
             Dim byteDeCompressed() As Byte
-            Dim asmStream As New MemoryStream(byteCompressed) 'contains zipped file
-            Dim cmpStream As New GZipStream(asmStream, CompressionMode.Decompress)
+            Dim compressedStream As New MemoryStream(byteCompressed) 'contains zipped file
+            Dim cmpStream As New GZipStream(compressedStream, CompressionMode.Decompress)
             Dim byteLengthBytes(3) As Byte
-            asmStream.Position = asmStream.Length - 4 'the footer's last 4 bytes hold the original size
-            asmStream.Read(byteLengthBytes, 0, 4)
+            compressedStream.Position = compressedStream.Length - 4 'the footer's last 4 bytes hold the original size
+            compressedStream.Read(byteLengthBytes, 0, 4)
             intLength = BitConverter.ToInt32(byteLengthBytes, 0)
-            asmStream.Position = 0
+            compressedStream.Position = 0
             ReDim byteDeCompressed(0 To intLength - 1)
             cmpStream.Read(byteDeCompressed, 0, intLength)
 
             cmpStream.Dispose()
-            asmStream.Dispose()
+            compressedStream.Dispose()
             Return byteDeCompressed
         Catch ex As Exception
             Return Nothing
@@ -105,7 +104,7 @@ Public Class AdminDatabase
         Dim conn As SqlConnection = New SqlConnection(SQLexec.GetConnectionString)
         Dim lostRows As Integer = 0
         Try
-            Dim NewDataSet As DataTable
+            Dim newTable As DataTable
             Dim adapter As SqlDataAdapter
             Dim builder As SqlCommandBuilder
             Dim newRow As DataRow
@@ -114,7 +113,7 @@ Public Class AdminDatabase
             Dim ds As New DataSet
             Dim newds As New DataSet
             Using stream As FileStream = File.Open(Server.MapPath("~/Downloads/BackUp/" & Path.GetFileName(fileRestore)), FileMode.Open)
-                Dim buffer((stream.Length + 1) - 1) As Byte
+                Dim buffer(stream.Length) As Byte
                 stream.Read(buffer, 0, buffer.Length)
                 Dim var As Byte
                 var = buffer(10)
@@ -137,13 +136,13 @@ Public Class AdminDatabase
                     SQLexec.ExecuteNonQuery("DELETE FROM [" + currentTable.TableName.Replace("]", "]]") + "]")
                     SQLexec.ExecuteNonQuery("DBCC CHECKIDENT ([" & currentTable.TableName.Replace("]", "]]") & "], reseed, 0);")
                     For Each currentRow In currentTable.Rows
-                        NewDataSet = newds.Tables.Item(currentTable.TableName) 'Table to which row will be inserted.
-                        newRow = NewDataSet.NewRow()
+                        newTable = newds.Tables.Item(currentTable.TableName) 'Table to which row will be inserted.
+                        newRow = newTable.NewRow()
                         For Each col As DataColumn In currentTable.Columns
                             newRow.Item(col.ColumnName) = currentRow.Item(col.ColumnName)
                         Next
-                        NewDataSet.Rows.Add(newRow)
-                        NewDataSet = Nothing
+                        newTable.Rows.Add(newRow)
+                        newTable = Nothing
                         builder = New SqlCommandBuilder(adapter)
                         ReseedFor(currentRow, conn)
                         Try
@@ -160,13 +159,13 @@ Public Class AdminDatabase
             adapter = New SqlDataAdapter("SELECT * FROM Tasks WHERE 1=2", conn)
             adapter.Fill(newds, dt.TableName) 'Brings current data structure of table 
             For Each currentRow In dt.Rows
-                NewDataSet = newds.Tables.Item(dt.TableName) 'Table to which row will be inserted.
-                newRow = NewDataSet.NewRow()
+                newTable = newds.Tables.Item(dt.TableName) 'Table to which row will be inserted.
+                newRow = newTable.NewRow()
                 For Each col As DataColumn In dt.Columns
                     newRow.Item(col.ColumnName) = currentRow.Item(col.ColumnName)
                 Next
-                NewDataSet.Rows.Add(newRow)
-                NewDataSet = Nothing
+                newTable.Rows.Add(newRow)
+                newTable = Nothing
                 builder = New SqlCommandBuilder(adapter)
                 ReseedFor(currentRow, conn)
                 Try
