@@ -48,13 +48,13 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxEditors.ASPxLabel
             __ctrl = New Global.DevExpress.Web.ASPxEditors.ASPxLabel()
             Me.lblTitle = __ctrl
-            CType(__ctrl, System.Web.UI.Control).TemplateControl = Me
-            CType(__ctrl, System.Web.UI.Control).ApplyStyleSheetSkin(Me)
-            CType(__ctrl, System.Web.UI.Control).ID = "lblTitle"
+            __ctrl.TemplateControl = Me
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "lblTitle"
             __ctrl.Text = "Options \ BackUp Restore"
             ' 11-point bold makes the title stand out from the default label font.
-            CType(__ctrl, System.Web.UI.WebControls.WebControl).Font.Size = New System.Web.UI.WebControls.FontUnit(New System.Web.UI.WebControls.Unit(11, System.Web.UI.WebControls.UnitType.Point))
-            CType(__ctrl, System.Web.UI.WebControls.WebControl).Font.Bold = True
+            __ctrl.Font.Size = New System.Web.UI.WebControls.FontUnit(New System.Web.UI.WebControls.Unit(11, System.Web.UI.WebControls.UnitType.Point))
+            __ctrl.Font.Bold = True
             Return __ctrl
         End Function
 
@@ -62,10 +62,10 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxEditors.ASPxHyperLink
             __ctrl = New Global.DevExpress.Web.ASPxEditors.ASPxHyperLink()
             Me.hlHelp = __ctrl
-            CType(__ctrl, System.Web.UI.Control).TemplateControl = Me
-            CType(__ctrl, System.Web.UI.Control).ApplyStyleSheetSkin(Me)
+            __ctrl.TemplateControl = Me
+            __ctrl.ApplyStyleSheetSkin(Me)
             __ctrl.Target = "_blank"
-            CType(__ctrl, System.Web.UI.Control).ID = "hlHelp"
+            __ctrl.ID = "hlHelp"
             __ctrl.NavigateUrl = "http://www.vendor.example/Products/ITM/Documentation.aspx"
             __ctrl.Text = "Online Help"
             Return __ctrl
@@ -75,15 +75,15 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxEditors.ASPxButton
             __ctrl = New Global.DevExpress.Web.ASPxEditors.ASPxButton()
             Me.btnBackUp = __ctrl
-            CType(__ctrl, System.Web.UI.Control).TemplateControl = Me
-            CType(__ctrl, System.Web.UI.Control).ApplyStyleSheetSkin(Me)
-            CType(__ctrl, System.Web.UI.Control).ID = "btnBackUp"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).CssPostfix = "BlackGlass"
+            __ctrl.TemplateControl = Me
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "btnBackUp"
+            __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
+            __ctrl.CssPostfix = "BlackGlass"
             __ctrl.Text = "Back Up"
             ' AutoPostBack makes a click submit the form to the server.
             __ctrl.AutoPostBack = True
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).Width = New System.Web.UI.WebControls.Unit(90, System.Web.UI.WebControls.UnitType.Pixel)
+            __ctrl.Width = New System.Web.UI.WebControls.Unit(90, System.Web.UI.WebControls.UnitType.Pixel)
             Return __ctrl
         End Function
 
@@ -128,7 +128,7 @@ Namespace ASP
             ' as plain text.
             __ctrl.FieldName = "BackUp"
             __ctrl.VisibleIndex = 0
-            CType(__ctrl, Global.DevExpress.Web.ASPxGridView.GridViewColumn).Width = New System.Web.UI.WebControls.Unit(500, System.Web.UI.WebControls.UnitType.Pixel)
+            __ctrl.Width = New System.Web.UI.WebControls.Unit(500, System.Web.UI.WebControls.UnitType.Pixel)
             Return __ctrl
         End Function
 
@@ -139,11 +139,11 @@ Namespace ASP
             __ctrl.ApplyStyleSheetSkin(Me)
             ' Each row repeats the ID "btnRestore". This works because IDs only need to be unique
             ' within each row's template container.
-            CType(__ctrl, System.Web.UI.Control).ID = "btnRestore"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).CssPostfix = "BlackGlass"
+            __ctrl.ID = "btnRestore"
+            __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
+            __ctrl.CssPostfix = "BlackGlass"
             __ctrl.Text = "Restore"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).Width = New System.Web.UI.WebControls.Unit(70, System.Web.UI.WebControls.UnitType.Pixel)
+            __ctrl.Width = New System.Web.UI.WebControls.Unit(70, System.Web.UI.WebControls.UnitType.Pixel)
             ' AutoPostBack together with PostBackUrl submits the form to the URL bound for this
             ' row.
             __ctrl.AutoPostBack = True
@@ -173,9 +173,9 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxGridView.GridViewDataTextColumn
             __ctrl = New Global.DevExpress.Web.ASPxGridView.GridViewDataTextColumn()
             __ctrl.DataItemTemplate = New System.Web.UI.CompiledTemplateBuilder(New System.Web.UI.BuildTemplateMethod(AddressOf Me.__BuildControl__control7))
-            CType(__ctrl, Global.DevExpress.Web.ASPxGridView.GridViewColumn).Caption = "#"
+            __ctrl.Caption = "#"
             __ctrl.VisibleIndex = 1
-            CType(__ctrl, Global.DevExpress.Web.ASPxGridView.GridViewColumn).Width = New System.Web.UI.WebControls.Unit(20, System.Web.UI.WebControls.UnitType.Pixel)
+            __ctrl.Width = New System.Web.UI.WebControls.Unit(20, System.Web.UI.WebControls.UnitType.Pixel)
             Return __ctrl
         End Function
 
@@ -185,11 +185,11 @@ Namespace ASP
             __ctrl.TemplateControl = Me
             __ctrl.ApplyStyleSheetSkin(Me)
             ' Each row repeats the ID "btnDelete", as in the Restore column.
-            CType(__ctrl, System.Web.UI.Control).ID = "btnDelete"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).CssPostfix = "BlackGlass"
+            __ctrl.ID = "btnDelete"
+            __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
+            __ctrl.CssPostfix = "BlackGlass"
             __ctrl.Text = "Delete"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).Width = New System.Web.UI.WebControls.Unit(70, System.Web.UI.WebControls.UnitType.Pixel)
+            __ctrl.Width = New System.Web.UI.WebControls.Unit(70, System.Web.UI.WebControls.UnitType.Pixel)
             __ctrl.AutoPostBack = True
             AddHandler __ctrl.DataBinding, AddressOf Me.__DataBinding__control11
             Return __ctrl
@@ -216,9 +216,9 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxGridView.GridViewDataTextColumn
             __ctrl = New Global.DevExpress.Web.ASPxGridView.GridViewDataTextColumn()
             __ctrl.DataItemTemplate = New System.Web.UI.CompiledTemplateBuilder(New System.Web.UI.BuildTemplateMethod(AddressOf Me.__BuildControl__control10))
-            CType(__ctrl, Global.DevExpress.Web.ASPxGridView.GridViewColumn).Caption = "#"
+            __ctrl.Caption = "#"
             __ctrl.VisibleIndex = 2
-            CType(__ctrl, Global.DevExpress.Web.ASPxGridView.GridViewColumn).Width = New System.Web.UI.WebControls.Unit(20, System.Web.UI.WebControls.UnitType.Pixel)
+            __ctrl.Width = New System.Web.UI.WebControls.Unit(20, System.Web.UI.WebControls.UnitType.Pixel)
             Return __ctrl
         End Function
 
@@ -239,17 +239,17 @@ Namespace ASP
         ''' The image folder follows the same BlackGlass theme path as the CSS files.
         ''' </summary>
         Private Sub __BuildControl__control12(ByVal __ctrl As Global.DevExpress.Web.ASPxGridView.GridViewImages)
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ImagesBase).ImageFolder = "~/App_Themes/BlackGlass/{0}/"
+            __ctrl.ImageFolder = "~/App_Themes/BlackGlass/{0}/"
         End Sub
 
         Private Sub __BuildControl__control14(ByVal __ctrl As Global.DevExpress.Web.ASPxGridView.GridViewHeaderStyle)
-            CType(__ctrl, Global.DevExpress.Web.ASPxGridView.GridViewStyleBase).ImageSpacing = New System.Web.UI.WebControls.Unit(5, System.Web.UI.WebControls.UnitType.Pixel)
+            __ctrl.ImageSpacing = New System.Web.UI.WebControls.Unit(5, System.Web.UI.WebControls.UnitType.Pixel)
             __ctrl.SortingImageSpacing = New System.Web.UI.WebControls.Unit(5, System.Web.UI.WebControls.UnitType.Pixel)
         End Sub
 
         Private Sub __BuildControl__control13(ByVal __ctrl As Global.DevExpress.Web.ASPxGridView.GridViewStyles)
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.StylesBase).CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.StylesBase).CssPostfix = "BlackGlass"
+            __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
+            __ctrl.CssPostfix = "BlackGlass"
             ' Only the header style gets extra spacing: 5px beside images and 5px beside the sort
             ' glyph.
             Me.__BuildControl__control14(__ctrl.Header)
@@ -259,15 +259,15 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxGridView.ASPxGridView
             __ctrl = New Global.DevExpress.Web.ASPxGridView.ASPxGridView()
             Me.grBackUps = __ctrl
-            CType(__ctrl, System.Web.UI.Control).TemplateControl = Me
-            CType(__ctrl, System.Web.UI.Control).ApplyStyleSheetSkin(Me)
-            CType(__ctrl, System.Web.UI.Control).ID = "grBackUps"
+            __ctrl.TemplateControl = Me
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "grBackUps"
             ' With auto-generation off, the grid shows only the three columns built below. Its
             ' data source must still expose a "BackUp" field.
             __ctrl.AutoGenerateColumns = False
             __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
             __ctrl.CssPostfix = "BlackGlass"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).Width = New System.Web.UI.WebControls.Unit(400, System.Web.UI.WebControls.UnitType.Pixel)
+            __ctrl.Width = New System.Web.UI.WebControls.Unit(400, System.Web.UI.WebControls.UnitType.Pixel)
             Me.__BuildControl__control2(__ctrl.Columns)
             Me.__BuildControl__control12(__ctrl.Images)
             Me.__BuildControl__control13(__ctrl.Styles)
@@ -319,8 +319,8 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxEditors.ASPxLabel
             __ctrl = New Global.DevExpress.Web.ASPxEditors.ASPxLabel()
             Me.lblSubTitle = __ctrl
-            CType(__ctrl, System.Web.UI.Control).ApplyStyleSheetSkin(Me)
-            CType(__ctrl, System.Web.UI.Control).ID = "lblSubTitle"
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "lblSubTitle"
             __ctrl.Text = "Upload a backup"
             Return __ctrl
         End Function
@@ -384,11 +384,11 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxEditors.ASPxButton
             __ctrl = New Global.DevExpress.Web.ASPxEditors.ASPxButton()
             Me.btnUploadBackUp = __ctrl
-            CType(__ctrl, System.Web.UI.Control).TemplateControl = Me
-            CType(__ctrl, System.Web.UI.Control).ApplyStyleSheetSkin(Me)
-            CType(__ctrl, System.Web.UI.Control).ID = "btnUploadBackUp"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
-            CType(__ctrl, Global.DevExpress.Web.ASPxClasses.ASPxWebControl).CssPostfix = "BlackGlass"
+            __ctrl.TemplateControl = Me
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "btnUploadBackUp"
+            __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
+            __ctrl.CssPostfix = "BlackGlass"
             __ctrl.Text = "Upload"
             Return __ctrl
         End Function
@@ -397,11 +397,11 @@ Namespace ASP
             Dim __ctrl As Global.DevExpress.Web.ASPxEditors.ASPxLabel
             __ctrl = New Global.DevExpress.Web.ASPxEditors.ASPxLabel()
             Me.lblAcnowledge = __ctrl
-            CType(__ctrl, System.Web.UI.Control).TemplateControl = Me
-            CType(__ctrl, System.Web.UI.Control).ApplyStyleSheetSkin(Me)
-            CType(__ctrl, System.Web.UI.Control).ID = "lblAcnowledge"
-            CType(__ctrl, Global.DevExpress.Web.ASPxEditors.ASPxEditBase).CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
-            CType(__ctrl, Global.DevExpress.Web.ASPxEditors.ASPxEditBase).CssPostfix = "BlackGlass"
+            __ctrl.TemplateControl = Me
+            __ctrl.ApplyStyleSheetSkin(Me)
+            __ctrl.ID = "lblAcnowledge"
+            __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
+            __ctrl.CssPostfix = "BlackGlass"
             Return __ctrl
         End Function
 
