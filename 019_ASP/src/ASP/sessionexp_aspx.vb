@@ -79,7 +79,7 @@ Namespace ASP
         End Function
 
         Private Sub __BuildControlContent1(ByVal __ctrl As Control)
-            Dim parser As IParserAccessor = CType(__ctrl, IParserAccessor)
+            Dim parser As IParserAccessor = __ctrl
             ' Literals are adjacent slices of the shared string resource: 0–950, 950–1992,
             ' 1992–2278. The order of AddParsedSubObject calls is the order of the markup.
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 950, True))
@@ -100,7 +100,7 @@ Namespace ASP
             Me.InitializeCulture()
             ' This method runs only when Main.master instantiates ContentPlaceHolder1.
             Me.AddContentTemplate("ContentPlaceHolder1", New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControlContent1)))
-            Dim parser As IParserAccessor = CType(__ctrl, IParserAccessor)
+            Dim parser As IParserAccessor = __ctrl
             ' With a master page set, only whitespace may sit outside content templates.
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf))
         End Sub
