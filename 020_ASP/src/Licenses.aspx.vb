@@ -34,11 +34,9 @@ Partial Public Class Licenses
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         AppLicenses.SetLicenedCheck(Session)
         isAdminUser()
-        Dim ctrlX As Control
         ' Main.master must contain tblLeftMenuOptions, or FindControl returns Nothing and setting
         ' Visible throws.
-        ctrlX = Master.FindControl("tblLeftMenuOptions")
-        ctrlX.Visible = True
+        Master.FindControl("tblLeftMenuOptions").Visible = True
         ' Groups(1) is the second group, so the navbar needs at least two.
         CType(Master.FindControl("NavBarLeftITMOptions"), DevExpress.Web.ASPxNavBar.ASPxNavBar).Groups(1).Visible = True
         Title = Title & "Licenses"
