@@ -7,7 +7,6 @@ Imports System.Web.UI.WebControls
 Imports DevExpress.Web.ASPxEditors
 Imports ValidationSettings = DevExpress.Web.ASPxEditors.ValidationSettings
 Imports DevExpress.Web.ASPxClasses
-Imports DevExpress.Web.ASPxTabControl
 
 
 Namespace ASP
@@ -417,7 +416,7 @@ Partial Public Class changepass_aspx
         Dim newPassBox As ASPxTextBox
         Dim retypeLabel As ASPxLabel
         Dim retypeBox As ASPxTextBox
-        Dim parser As IParserAccessor = CType(__ctrl, IParserAccessor)
+        Dim parser As IParserAccessor = __ctrl
         parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 462, True))
         passwordsSource = Me.__BuildControldsPasswords()
         parser.AddParsedSubObject(passwordsSource)
@@ -464,7 +463,7 @@ Partial Public Class changepass_aspx
         __ctrl.MasterPageFile = "~/Main.master"
         Me.InitializeCulture()
         Me.AddContentTemplate("ContentPlaceHolder1", New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControlContent1)))
-        Dim parser As IParserAccessor = CType(__ctrl, IParserAccessor)
+        Dim parser As IParserAccessor = __ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf))
     End Sub
 
