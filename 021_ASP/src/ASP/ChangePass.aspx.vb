@@ -131,10 +131,7 @@ Partial Public Class changepass_aspx
         __ctrl.ApplyStyleSheetSkin(Me)
         __ctrl.ID = "lblLogin"
         __ctrl.Text = "Options \ Change Password"
-        Dim font As FontInfo = __ctrl.Font
-        Dim size As Unit = New Unit(11.0R, UnitType.Point)
-        Dim fontSize As FontUnit = New FontUnit(size)
-        font.Size = fontSize
+        __ctrl.Font.Size = New FontUnit(New Unit(11.0R, UnitType.Point))
         __ctrl.Font.Bold = True
         Return __ctrl
     End Function
@@ -167,10 +164,8 @@ Partial Public Class changepass_aspx
     End Sub
 
     Private Sub __BuildControl__control14(ByVal __ctrl As Paddings)
-        Dim padding As Unit = New Unit(3.0R, UnitType.Pixel)
-        __ctrl.Padding = padding
-        padding = New Unit(4.0R, UnitType.Pixel)
-        __ctrl.PaddingLeft = padding
+        __ctrl.Padding = New Unit(3.0R, UnitType.Pixel)
+        __ctrl.PaddingLeft = New Unit(4.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control15(ByVal __ctrl As BackgroundImage)
@@ -180,13 +175,11 @@ Partial Public Class changepass_aspx
     Private Sub __BuildControl__control16(ByVal __ctrl As BorderWrapper)
         __ctrl.BorderColor = Color.FromArgb(253, 77, 62)
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Solid
-        Dim borderWidth As Unit = New Unit(1.0R, UnitType.Pixel)
-        __ctrl.BorderWidth = borderWidth
+        __ctrl.BorderWidth = New Unit(1.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control17(ByVal __ctrl As Paddings)
-        Dim padding As Unit = New Unit(3.0R, UnitType.Pixel)
-        __ctrl.PaddingRight = padding
+        __ctrl.PaddingRight = New Unit(3.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control13(ByVal __ctrl As ErrorFrameStyle)
@@ -209,8 +202,7 @@ Partial Public Class changepass_aspx
         __ctrl.TemplateControl = Me
         __ctrl.ApplyStyleSheetSkin(Me)
         __ctrl.ID = "tbOldPass"
-        Dim width As Unit = New Unit(200.0R, UnitType.Pixel)
-        __ctrl.Width = width
+        __ctrl.Width = New Unit(200.0R, UnitType.Pixel)
         __ctrl.MaxLength = 128
         __ctrl.Password = True
         Me.__BuildControl__control11(__ctrl.ValidationSettings)
@@ -233,10 +225,8 @@ Partial Public Class changepass_aspx
     End Sub
 
     Private Sub __BuildControl__control21(ByVal __ctrl As Paddings)
-        Dim padding As Unit = New Unit(3.0R, UnitType.Pixel)
-        __ctrl.Padding = padding
-        padding = New Unit(4.0R, UnitType.Pixel)
-        __ctrl.PaddingLeft = padding
+        __ctrl.Padding = New Unit(3.0R, UnitType.Pixel)
+        __ctrl.PaddingLeft = New Unit(4.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control22(ByVal __ctrl As BackgroundImage)
@@ -246,13 +236,11 @@ Partial Public Class changepass_aspx
     Private Sub __BuildControl__control23(ByVal __ctrl As BorderWrapper)
         __ctrl.BorderColor = Color.FromArgb(253, 77, 62)
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Solid
-        Dim borderWidth As Unit = New Unit(1.0R, UnitType.Pixel)
-        __ctrl.BorderWidth = borderWidth
+        __ctrl.BorderWidth = New Unit(1.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control24(ByVal __ctrl As Paddings)
-        Dim padding As Unit = New Unit(3.0R, UnitType.Pixel)
-        __ctrl.PaddingRight = padding
+        __ctrl.PaddingRight = New Unit(3.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control20(ByVal __ctrl As ErrorFrameStyle)
@@ -275,8 +263,7 @@ Partial Public Class changepass_aspx
         __ctrl.TemplateControl = Me
         __ctrl.ApplyStyleSheetSkin(Me)
         __ctrl.ID = "tbPass"
-        Dim width As Unit = New Unit(200.0R, UnitType.Pixel)
-        __ctrl.Width = width
+        __ctrl.Width = New Unit(200.0R, UnitType.Pixel)
         __ctrl.MaxLength = 128
         __ctrl.Password = True
         Me.__BuildControl__control18(__ctrl.ValidationSettings)
@@ -299,10 +286,8 @@ Partial Public Class changepass_aspx
     End Sub
 
     Private Sub __BuildControl__control28(ByVal __ctrl As Paddings)
-        Dim padding As Unit = New Unit(3.0R, UnitType.Pixel)
-        __ctrl.Padding = padding
-        padding = New Unit(4.0R, UnitType.Pixel)
-        __ctrl.PaddingLeft = padding
+        __ctrl.Padding = New Unit(3.0R, UnitType.Pixel)
+        __ctrl.PaddingLeft = New Unit(4.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control29(ByVal __ctrl As BackgroundImage)
@@ -312,13 +297,11 @@ Partial Public Class changepass_aspx
     Private Sub __BuildControl__control30(ByVal __ctrl As BorderWrapper)
         __ctrl.BorderColor = Color.FromArgb(253, 77, 62)
         __ctrl.BorderStyle = System.Web.UI.WebControls.BorderStyle.Solid
-        Dim borderWidth As Unit = New Unit(1.0R, UnitType.Pixel)
-        __ctrl.BorderWidth = borderWidth
+        __ctrl.BorderWidth = New Unit(1.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control31(ByVal __ctrl As Paddings)
-        Dim padding As Unit = New Unit(3.0R, UnitType.Pixel)
-        __ctrl.PaddingRight = padding
+        __ctrl.PaddingRight = New Unit(3.0R, UnitType.Pixel)
     End Sub
 
     Private Sub __BuildControl__control27(ByVal __ctrl As ErrorFrameStyle)
@@ -341,8 +324,7 @@ Partial Public Class changepass_aspx
         __ctrl.TemplateControl = Me
         __ctrl.ApplyStyleSheetSkin(Me)
         __ctrl.ID = "tbPass2"
-        Dim width As Unit = New Unit(200.0R, UnitType.Pixel)
-        __ctrl.Width = width
+        __ctrl.Width = New Unit(200.0R, UnitType.Pixel)
         __ctrl.MaxLength = 128
         __ctrl.Password = True
         Me.__BuildControl__control25(__ctrl.ValidationSettings)
@@ -359,8 +341,7 @@ Partial Public Class changepass_aspx
         __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
         __ctrl.CssPostfix = "BlackGlass"
         __ctrl.Text = "Update"
-        Dim width As Unit = New Unit(68.0R, UnitType.Pixel)
-        __ctrl.Width = width
+        __ctrl.Width = New Unit(68.0R, UnitType.Pixel)
         Return __ctrl
     End Function
 
@@ -375,8 +356,7 @@ Partial Public Class changepass_aspx
         __ctrl.CssFilePath = "~/App_Themes/BlackGlass/{0}/styles.css"
         __ctrl.CssPostfix = "BlackGlass"
         __ctrl.Text = "Cancel"
-        Dim width As Unit = New Unit(68.0R, UnitType.Pixel)
-        __ctrl.Width = width
+        __ctrl.Width = New Unit(68.0R, UnitType.Pixel)
         Return __ctrl
     End Function
 
