@@ -44,7 +44,6 @@ Partial Public Class TaskDelete
     ''' doubled.
     ''' </summary>
     Private Function isAdminUser() As String
-        Dim boolIsAdmin As String = Session("AdminStatus")
         If Session("AdminStatus") Then
             Return ""
         Else
