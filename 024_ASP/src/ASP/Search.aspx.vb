@@ -163,7 +163,7 @@ Namespace ASP
 
         Private Sub __BuildControl__control4(ByVal __ctrl As Global.System.Web.UI.Control)
             Dim __ctrl1 As DataBoundLiteralControl = Me.__BuildControl__control5()
-            Dim __parser As IParserAccessor = CType(__ctrl, IParserAccessor)
+            Dim __parser As IParserAccessor = __ctrl
             __parser.AddParsedSubObject(__ctrl1)
         End Sub
 
@@ -202,7 +202,7 @@ Namespace ASP
 
         Private Sub __BuildControl__control7(ByVal __ctrl As Global.System.Web.UI.Control)
             Dim __ctrl1 As DataBoundLiteralControl = Me.__BuildControl__control8()
-            Dim __parser As IParserAccessor = CType(__ctrl, IParserAccessor)
+            Dim __parser As IParserAccessor = __ctrl
             __parser.AddParsedSubObject(__ctrl1)
         End Sub
 
@@ -334,7 +334,7 @@ Namespace ASP
             Dim __ctrl6 As Global.DevExpress.Web.ASPxEditors.ASPxLabel
             Dim __ctrl7 As Global.DevExpress.Web.ASPxGridView.ASPxGridView
             Dim __ctrl8 As Global.DevExpress.Web.ASPxEditors.ASPxLabel
-            Dim __parser As IParserAccessor = CType(__ctrl, IParserAccessor)
+            Dim __parser As IParserAccessor = __ctrl
             __parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
             ' The data source is placed first in the content so that the grid, added later, can
             ' find it by ID.
@@ -377,7 +377,7 @@ Namespace ASP
             ' The placeholder name must match one declared in Main.master, or the content has
             ' nowhere to go.
             Me.AddContentTemplate("ContentPlaceHolder1", New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControlContent1)))
-            Dim __parser As IParserAccessor = CType(__ctrl, IParserAccessor)
+            Dim __parser As IParserAccessor = __ctrl
             __parser.AddParsedSubObject(New LiteralControl(vbCrLf))
         End Sub
 
