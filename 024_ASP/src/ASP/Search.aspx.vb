@@ -3,8 +3,8 @@ Imports System.Web.UI.WebControls
 
 Namespace ASP
     ''' <summary>
-    ''' Page type for the task list: the latest version of each undeleted task in a grid, plus a box
-    ''' and button for looking up a task.
+    ''' Page type for the task search: the latest version of each undeleted task in a grid, plus a
+    ''' box and button for searching the tasks.
     ''' </summary>
     <System.Runtime.CompilerServices.CompilerGlobalScope()> _
     Public Class search_aspx
@@ -94,7 +94,7 @@ Namespace ASP
             Me.hlHelp = ctrl
             ctrl.TemplateControl = Me
             ctrl.ApplyStyleSheetSkin(Me)
-            ' Help opens in a new window, so the list stays open.
+            ' Help opens in a new window, so the search stays open.
             ctrl.Target = "_blank"
             ctrl.ID = "hlHelp"
             ctrl.NavigateUrl = "http://www.vendor.example/Products/ITM/Documentation.aspx"
