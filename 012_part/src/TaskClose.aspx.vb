@@ -29,7 +29,7 @@ Public Class TaskClose
         Helper.LoginCheck(Session, Response) 'check that user is logged in. If not redirect
         If Not IsPostBack Then
             Session.Remove("JustSubmitted")
-            Dim whereClause As String = "  WHERE Tasks.ID=@currentTaskID" & (isAdminUser()) & " AND Tasks.ProjectID = @ProjectID"
+            Dim whereClause As String = "  WHERE Tasks.ID=@currentTaskID" & (getUserFilter()) & " AND Tasks.ProjectID = @ProjectID"
             dsTasks.SelectCommand &= whereClause
             dsTasks.SelectParameters.Add("currentTaskID", CStr(Session("currentTaskID")))
             dsTasks.SelectParameters.Add("ProjectID", CStr(Session("ProjectID")))
@@ -47,7 +47,7 @@ Public Class TaskClose
             Response.Redirect("Default.aspx")
         End If
     End Sub
-    Private Function isAdminUser() As String
+    Private Function getUserFilter() As String
         If Session("AdminStatus") Then
             Return ""
         Else
