@@ -26,7 +26,7 @@ Partial Public Class TaskDescription
         Dim taskKey As Integer = 0
         Integer.TryParse(CStr(Request.QueryString("ID")), taskKey)
         'The task, its attachments and uploads take one filter: a task that is not the user's is not opened
-        Dim whereClause As String = "  WHERE ID='" & taskKey & "'" & isAdminUser() & " AND Tasks.ProjectID = " & Session("ProjectID")
+        Dim whereClause As String = "  WHERE ID='" & taskKey & "'" & getUserFilter() & " AND Tasks.ProjectID = " & Session("ProjectID")
         Session("TaskID") = SQLexec.Read("SELECT TaskID FROM Tasks" & whereClause)
         If Session("TaskID") = "" Then Response.Redirect("Default.aspx")
 
@@ -55,7 +55,7 @@ Partial Public Class TaskDescription
     End Sub
 
     'check if select all roles
-    Private Function isAdminUser() As String
+    Private Function getUserFilter() As String
 
         If CType(Session("AdminStatus"), Boolean) = True Then
             Return ""
