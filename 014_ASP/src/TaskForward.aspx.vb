@@ -20,7 +20,7 @@ Public Class TaskForward
             whereClause = "" & _
              "" & _
              "  WHERE Tasks.ID='" & Replace(CStr(Session("currentTaskID")), "'", "''") & "'" & _
-             isAdminUser() & _
+             getUserFilter() & _
              " AND Tasks.ProjectID = '" & Replace(CStr(Session("ProjectID")), "'", "''") & "'"
             ' The added text starts with WHERE, so the configured SelectCommand must end before
             ' any WHERE clause.
@@ -52,7 +52,7 @@ Public Class TaskForward
 
     'used to check if admin. if not admin, search results will include only 
     'tasks assigned to current user
-    Private Function isAdminUser() As String
+    Private Function getUserFilter() As String
         Dim ret As String
 
         '
