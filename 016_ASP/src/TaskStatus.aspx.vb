@@ -17,7 +17,7 @@ Public Class TaskStatus
             Session.Remove("JustSubmitted")
 
             'Select bookmarked task (by currentTaskID session variable)
-            Dim where As String = "  WHERE Tasks.ID='" & Session("currentTaskID") & "'" & isAdminUser() & " AND Tasks.ProjectID = " & Session("ProjectID")
+            Dim where As String = "  WHERE Tasks.ID='" & Session("currentTaskID") & "'" & getUserFilter() & " AND Tasks.ProjectID = " & Session("ProjectID")
             dsTasks.SelectCommand = dsTasks.SelectCommand + where
 
 
@@ -39,7 +39,7 @@ Public Class TaskStatus
         End If
     End Sub
 
-    Private Function isAdminUser() As String
+    Private Function getUserFilter() As String
         If Session("AdminStatus") Then
             Return ""
         Else
