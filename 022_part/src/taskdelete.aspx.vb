@@ -18,7 +18,7 @@ Partial Public Class TaskDelete
             Session.Remove("JustSubmitted")
 
             ' Show only the given project
-            Dim sqlWHERE As String = "  WHERE Tasks.ID='" & Replace(Convert.ToString(Session("currentTaskID")), "'", "''") & "'" & Me.isAdminUser() & " AND Tasks.ProjectID = " & SqlNumber(Session("ProjectID"))
+            Dim sqlWHERE As String = "  WHERE Tasks.ID='" & Replace(Convert.ToString(Session("currentTaskID")), "'", "''") & "'" & Me.getUserFilter() & " AND Tasks.ProjectID = " & SqlNumber(Session("ProjectID"))
             dsTasks.SelectCommand += sqlWHERE
 
         End If
@@ -43,7 +43,7 @@ Partial Public Class TaskDelete
     ''' Admins get no extra filter; others are limited to tasks assigned to them, with quotes
     ''' doubled.
     ''' </summary>
-    Private Function isAdminUser() As String
+    Private Function getUserFilter() As String
         If Session("AdminStatus") Then
             Return ""
         Else
