@@ -61,7 +61,7 @@ Public Class NewTask
             e.Values("RemainderDate") = "NULL"
         End If
 
-        InsertNewTask(e.Values("TaskID"), e.Values("VerID"), e.Values("Title"), e.Values("TypeID"), e.Values("PriorityID"), e.Values("StatusID"), e.Values("ReasonID"), e.Values("AssignedToID"), e.Values("CreatedByID"), e.Values("Description"), e.Values("StartDate"), e.Values("EndDate"), 0, 0, e.Values("RemainderDate"), "1", "0", Session("ProjectID"))
+        InsertNewTask(e.Values("VerID"), e.Values("Title"), e.Values("TypeID"), e.Values("PriorityID"), e.Values("StatusID"), e.Values("ReasonID"), e.Values("AssignedToID"), e.Values("CreatedByID"), e.Values("Description"), e.Values("StartDate"), e.Values("EndDate"), 0, 0, e.Values("RemainderDate"), "1", "0", Session("ProjectID"))
         ' The row is written by InsertNewTask above, so the insert is cancelled here to keep the
         ' DetailsView data source from inserting the task a second time.
         e.Cancel = True
@@ -106,8 +106,7 @@ Public Class NewTask
     ''' or Nothing start or end date is stored as NULL. Other Nothing values become NULL through
     ''' DbValue.
     ''' </summary>
-    Protected Sub InsertNewTask(Optional ByVal strTaskID As String = "TaskID", _
-                                Optional ByVal strVerID As String = "VerID", _
+    Protected Sub InsertNewTask(Optional ByVal strVerID As String = "VerID", _
                                 Optional ByVal strTitle As String = "title", _
                                 Optional ByVal strTypeID As String = "TypeID", _
                                 Optional ByVal strPriorityID As String = "PriorityID", _
